@@ -1,0 +1,65 @@
+Partial Class frmClientInsIp
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents cmdPrev As System.Windows.Forms.Button
+    Friend WithEvents btnProceed As System.Windows.Forms.Button
+    Friend WithEvents pnlSvrPrdInfo As System.Windows.Forms.Panel
+    Friend WithEvents txtClientName As System.Windows.Forms.TextBox
+    Friend WithEvents cmbPrdAvailableList As System.Windows.Forms.ComboBox
+    Friend WithEvents lblClientName As System.Windows.Forms.Label
+    Friend WithEvents btnTestConnection As System.Windows.Forms.Button
+    Friend WithEvents txtserverip As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents lblserverip As System.Windows.Forms.Label
+    Friend WithEvents lblSts As System.Windows.Forms.Label
+    Friend WithEvents lblSelectPrd As System.Windows.Forms.Label
+    Friend WithEvents PnlInstallPath As System.Windows.Forms.Panel
+    Friend WithEvents cmbDrive As System.Windows.Forms.ComboBox
+    Friend WithEvents txtBrowse As System.Windows.Forms.TextBox
+    Friend WithEvents cmdBrowse As System.Windows.Forms.Button
+    Friend WithEvents lblInstallationPath As System.Windows.Forms.Label
+    Friend WithEvents lblfreediskspace As System.Windows.Forms.Label
+    Friend WithEvents pnlInsSts As System.Windows.Forms.Panel
+    Friend WithEvents pgNTinsContious As System.Windows.Forms.ProgressBar
+    Friend WithEvents lblInstallInfo As System.Windows.Forms.Label
+    Friend WithEvents cmdSelectPOS As System.Windows.Forms.Button
+    Friend WithEvents chkDownload As System.Windows.Forms.CheckBox
+    Friend WithEvents downloadPanel As System.Windows.Forms.Panel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lbldownloadsts As System.Windows.Forms.Label
+    Friend WithEvents pBarTotalProgress As System.Windows.Forms.ProgressBar
+    Friend WithEvents lblInstallStatus As System.Windows.Forms.Label
+    Friend WithEvents sqlbrowsePanel As System.Windows.Forms.Panel
+    Friend WithEvents chckBoxSql As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cmdSelectSQL As System.Windows.Forms.Button
+    Friend WithEvents Pnlsqldownloadsts As System.Windows.Forms.Panel
+    Friend WithEvents lblSqlDownloadSts As System.Windows.Forms.Label
+    Friend WithEvents PrgsBarSql As System.Windows.Forms.ProgressBar
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents PnSqlInstall As System.Windows.Forms.Panel
+    Friend WithEvents PrgSqlInstall As System.Windows.Forms.ProgressBar
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents brwsePanel As System.Windows.Forms.Panel
+    Friend WithEvents chckHaveBckp As System.Windows.Forms.CheckBox
+    Friend WithEvents chkZipFormat As System.Windows.Forms.CheckBox
+    Friend WithEvents browseDb As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents bckPanel As System.Windows.Forms.Panel
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents customerInfoPnl As System.Windows.Forms.Panel
+    Friend WithEvents lblServerOrClient As System.Windows.Forms.Label
+    Friend WithEvents lblLastTransaction As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents lblcustomerName As System.Windows.Forms.Label
+    Friend WithEvents lblversion As System.Windows.Forms.Label
+    Friend WithEvents lblVertical As System.Windows.Forms.Label
+    Friend WithEvents lblcustId As System.Windows.Forms.Label
+    Friend WithEvents lblShopName As System.Windows.Forms.Label
+    Friend WithEvents lblproduct As System.Windows.Forms.Label
+    Friend WithEvents cmbInstalledby As System.Windows.Forms.ComboBox
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents txtInstalledBy As System.Windows.Forms.TextBox
+
+End Class
