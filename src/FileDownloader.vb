@@ -322,9 +322,33 @@ Public Class FileDownloader
 	Public Event PropertyChanged As EventHandler
 
 	''' <summary>
-	''' Occurs when the downloading process completes or is canceled.
+	''' Occurs when the downloading process completes, once after all files.
 	''' </summary>
 	Public Event Completed As EventHandler
+
+	''' <summary>
+	''' Occurs when the downloading process starts or ends.
+	''' </summary>
+	Public Event StateChanged As EventHandler
+
+	''' <summary>
+	''' Occurs before the file sizes are calculated, and for each file whose size is calculated.
+	''' </summary>
+	Public Event CalculationFileSizesStarted As EventHandler
+	Public Event CalculatingFileSize(ByVal sender As Object, ByVal fileNumber As Integer)
+
+	''' <summary>
+	''' Occurs before a file is requested, and after it is written.
+	''' </summary>
+	Public Event FileDownloadAttempting As EventHandler
+	Public Event FileDownloadSucceeded As EventHandler
+
+	''' <summary>
+	''' Handled by the forms; this downloader has no cancel step that raises them.
+	''' </summary>
+	Public Event CancelRequested As EventHandler
+	Public Event DeletingFilesAfterCancel As EventHandler
+	Public Event Canceled As EventHandler
 
 #End Region
 
@@ -393,8 +417,9 @@ Public Class FileDownloader
 
 		Try
 			Dim req As WebRequest = WebRequest.Create(FileSrc)
-			Dim resp As WebResponse = req.GetResponse()
-			Return resp.ContentLength
+			Using resp As WebResponse = req.GetResponse()
+				Return resp.ContentLength
+			End Using
 
 		Catch ex As WebException
 			Return 0
@@ -411,8 +436,10 @@ Public Class FileDownloader
 		ReDim Me._Sizes(Me.Files.Count - 1)
 		ReDim Me._Progress(Me.Files.Count - 1)
 		Me._TotalSize = 0
+		RaiseEvent CalculationFileSizesStarted(Me, New EventArgs())
 
 		For i As Integer = 0 To Me.Files.Count - 1
+			RaiseEvent CalculatingFileSize(Me, i)
 
 			Me._Sizes(i) = Me._FileSizeProvider(Me.Files(i).Source)
 			Me._TotalSize += Me._Sizes(i)
@@ -429,6 +456,7 @@ Public Class FileDownloader
 		Try
 			Dim src As String = Me.Files(Index).Source
 			Dim Dest As String = If(String.IsNullOrEmpty(Me.LocalDirectory), Me.Files(Index).Destination, System.IO.Path.Combine(Me.LocalDirectory, Me.Files(Index).Destination))
+			RaiseEvent FileDownloadAttempting(Me, New EventArgs())
 			Dim req As WebRequest = WebRequest.Create(src)
 			Dim resp As WebResponse = req.GetResponse()
 
@@ -440,10 +468,9 @@ Public Class FileDownloader
 				End Using
 			End Using
 
-			Me.OnCompleted(New EventArgs())
+			RaiseEvent FileDownloadSucceeded(Me, New EventArgs())
 		Catch excep As WebException
 			Me._CurrentIndex = Me.Files.Count
-			Me.OnCompleted(New EventArgs())
 		End Try
 	End Sub
 
@@ -478,6 +505,7 @@ Public Class FileDownloader
 		If Me._CurrentIndex = -1 OrElse Me._CurrentIndex = Me.Files.Count Then
 			'downloading not in progress
 			Me._TotalProgress = 0
+			RaiseEvent StateChanged(Me, New EventArgs())
 			Me.CalculateFilesSizes()
 			OnFileSizesCalculationComplete(New EventArgs())
 			For i As Integer = 0 To Me.Files.Count - 1
@@ -488,6 +516,9 @@ Public Class FileDownloader
 				End If
 				Me.DownloadFile(i)
 			Next
+			Me._CurrentIndex = Me.Files.Count
+			RaiseEvent StateChanged(Me, New EventArgs())
+			Me.OnCompleted(New EventArgs())
 
 		End If
 	End Sub

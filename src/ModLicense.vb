@@ -16,7 +16,7 @@ Module ModLicense
     Public cmn_xd As New XmlDocument
     Public nodlst As XmlNodeList
     Public PosttoCRMHeaderValue As Integer
-    Public Function fnencrypt(ByRef strtext As String, ByRef strpwd As String)
+    Public Function fnencrypt(ByRef strtext As String, Optional ByRef strpwd As String = "")
         '    ' Description: encrypts the text using passwd .
         '    ' input parameter: sttext - Text to be encrypted
         '    '                  strpwd - password to be used for encryption
@@ -168,7 +168,7 @@ Module ModLicense
             log.Error(strMsg)
             doPOSTtoCRM(10, strMsg)
             If postErrorinitialized And Not dontposttosam Then
-                postToCRM.postError("Restore Exception, Customer Id " & custId & " , " & Msg, PostToCRM.PostIssuesToSAM.severity.medium, PostToCRM.PostIssuesToSAM.priority.medium, "PENDING DEVELOPER")
+                postToCRM.postError("Restore Exception, Customer Id " & custId & " , " & Msg, Global.PostToCRM.PostIssuesToSAM.severity.medium, Global.PostToCRM.PostIssuesToSAM.priority.medium, "PENDING DEVELOPER")
             End If
             MsgBox(Msg, MsgBoxStyle.Information + MsgBoxStyle.OkCancel)
             Dim ScreenshotPath As String = takeScreenShot()
@@ -212,7 +212,7 @@ Module ModLicense
         End Using
     End Function
 
-    Public Function doPOSTtoCRM(state As Integer, remarks As String) As String
+    Public Function doPOSTtoCRM(state As Integer, Optional remarks As String = "") As String
         Static time1 As DateTime = Now
         Dim url As String = serverPath & "/post_to_crm.php?type=doinstall&cust_id=" & _
                                         custId & "&sm_state=" & state & "&sm_remarks='" & remarks & _

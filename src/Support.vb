@@ -334,6 +334,7 @@ Public Class SQLVersionCheck
     Dim SQL2017 As String = "2017"
 End Class
 Public Class SystemInformation_cls
+    Implements IDisposable
     Private ram As Double
     Private cpucore As Double
     Private logicalcore As Double
@@ -359,6 +360,8 @@ Public Class SystemInformation_cls
         ' figure from the constructor.
         Return "OS_NAME=" & os_name & "|OS_VERSION=" & os_ver & "|CPU_NAME=" & cpu_name & "|RAM=" & ram & "|CPU_PHYSICAL_CORE=" & cpucore & "|CPU_LOGICAL_CORE=" & logicalcore
     End Function
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
     ''' <summary>
     ''' ram is a whole number of GB and logicalcore is a whole count. For example, 16 GB with 8
     ''' logical processors gives 5.

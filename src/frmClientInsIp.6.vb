@@ -242,10 +242,10 @@ Partial Public Class frmClientInsIp
         If downloader.TotalProgress Mod 1000 = 0 Then
 
         Else
-            ' Progress(0) is the percentage of the first queued file. Only one file is ever queued
+            ' downloader(0) is the percentage of the first queued file. Only one file is ever queued
             ' here, so it serves for both the bar and the label.
-            prg.Value = downloader.Progress(0)
-            lblprg.Text = String.Format("Downloaded {0} of {1} ({2}%) - ({3})", FileDownloader.FormatSizeBinary(downloader.TotalProgress, 2), FileDownloader.FormatSizeBinary(downloader.TotalSize, 2), downloader.Progress(0), speed)
+            prg.Value = downloader(0)
+            lblprg.Text = String.Format("Downloaded {0} of {1} ({2}%) - ({3})", FileDownloader.FormatSizeBinary(downloader.TotalProgress, 2), FileDownloader.FormatSizeBinary(downloader.TotalSize, 2), downloader(0), speed)
         End If
     End Sub
     Private Sub downloader_FileDownloadAttempting(ByVal sender As Object, ByVal e As System.EventArgs) Handles downloader.FileDownloadAttempting

@@ -132,13 +132,13 @@ Partial Public Class frmInstaller
     Sub GetproductSku()
         Try
 
-            If GFT_ProductName = "RPOS7" Then
+            If SOLBENIA_ProductName = "RPOS7" Then
                 skucode = "500070PL"
-            ElseIf GFT_ProductName = "RPOS6.5" Then
+            ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                 skucode = "500065PL"
-            ElseIf GFT_ProductName = "DE6" Then
+            ElseIf SOLBENIA_ProductName = "DE6" Then
                 skucode = "200060PL"
-            ElseIf GFT_ProductName = "DE5" Then
+            ElseIf SOLBENIA_ProductName = "DE5" Then
                 ' DE5 uses the SL code because no "200050PL" case exists. It still resolves to
                 ' "PF".
                 skucode = "200050SL"

@@ -121,7 +121,7 @@ Partial Public Class frmInstaller
 
                 Next
                 If customerType.ToUpper = "CUSTOMER" Then
-                    GFT_ProductName = tmpProdName(0)
+                    SOLBENIA_ProductName = tmpProdName(0)
                     version = tmpVersion(0)
                     PFcode = tmpFcode(0)
                     Prodgroup = tmpPGroup(0)
@@ -181,8 +181,8 @@ Partial Public Class frmInstaller
                 getCustIdinfo = False
                 Exit Function
             End If
-            If Trim(GFT_ProductName) = "DE" And customerType = "CUSTOMER" Then
-                MsgBox("Sorry. As of now we are not supporting " & GFT_ProductName & " .Please try to install with RPOS7 supported verticals", MsgBoxStyle.Information)
+            If Trim(SOLBENIA_ProductName) = "DE" And customerType = "CUSTOMER" Then
+                MsgBox("Sorry. As of now we are not supporting " & SOLBENIA_ProductName & " .Please try to install with RPOS7 supported verticals", MsgBoxStyle.Information)
                 getCustIdinfo = False
                 Exit Function
             End If

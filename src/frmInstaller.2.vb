@@ -64,8 +64,6 @@ Partial Public Class frmInstaller
     ''' </summary>
     Private InstallPath As String = My.Application.Info.DirectoryPath
 
-    Private Property downloader As FileDownloader = New FileDownloader(False)
-
     Private prdpath As String = ""
 
     Private Xpos_vertical As Integer = 20

@@ -141,7 +141,7 @@ Partial Public Class frmInstaller
                                         log.Info("Resume to dowload the data from cloud and installation path is " & InstallationPath)
                                         If File.Exists(InstallationPath & _
                                                        "\CloudDirectory\download.ini") Then
-                                            GFT_ProductName = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product")
+                                            SOLBENIA_ProductName = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product")
                                             DownloadedId = ReadIniValue(InstallationPath & "\CloudDirectory\download.ini", "LOCAL", "DownloadedId")
                                             ConnectPlusRequestId = ReadIniValue(InstallationPath & _
                                                    "\CloudDirectory\download.ini", "LOCAL",
@@ -167,7 +167,7 @@ Partial Public Class frmInstaller
                                                        "\CloudDirectory\download.ini", "LOCAL",
                                                                "LastMD5")
                                             strTranYearList = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "strTranYearList")
-                                            log.Info("Product name " + GFT_ProductName)
+                                            log.Info("Product name " + SOLBENIA_ProductName)
                                             Dim objconresPostIstallationStatus As New clsRestore(ProductAlias, custId, customerConnectPlusToken, connectServerpath, websyncServerpath, cp_env)
                                             ' Later steps post progress through
                                             ' objconresPostRestoreStatus, so it must be set before
@@ -242,7 +242,7 @@ Partial Public Class frmInstaller
                                             ' verification flow below continues.
                                             If Directory.Exists(Replace(FileName, ".zip", "")) Then
 
-                                                GFT_ProductName = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product")
+                                                SOLBENIA_ProductName = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product")
                                                 strTranYearList = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "strTranYearList")
                                                 GoTo importcontinue
                                             End If
@@ -285,7 +285,7 @@ Partial Public Class frmInstaller
                                             ' so when the folder named after the zip without
                                             ' ".zip" already exists.
                                             If Directory.Exists(Replace(FileName, ".zip", "")) Then
-                                                GFT_ProductName = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product")
+                                                SOLBENIA_ProductName = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product")
                                                 strTranYearList = ReadIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "strTranYearList")
                                                 GoTo unzipcontinue
                                             End If
@@ -405,8 +405,8 @@ Partial Public Class frmInstaller
                 If customerType = "EMPLOYEE" Or customerType = "PARTNER" Then
                     Dim i As Integer = 0
                     Do
-                        If tmpProdName(i) = GFT_ProductName Then
-                            GFT_ProductName = tmpProdName(i)
+                        If tmpProdName(i) = SOLBENIA_ProductName Then
+                            SOLBENIA_ProductName = tmpProdName(i)
                             version = tmpVersion(i)
                             PFcode = tmpFcode(i)
                             Prodgroup = tmpPGroup(i)
@@ -561,7 +561,7 @@ Partial Public Class frmInstaller
                     WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ConnectPlusInstallationStatus", "started")
                     WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "running", fnencrypt("downloading", "<encryption-key>"))
                     WriteIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Status", 5)
-                    WriteIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product", GFT_ProductName)
+                    WriteIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product", SOLBENIA_ProductName)
                     WriteIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "Product_Path", InstallationPath)
                     WriteIniValue(Environment.CurrentDirectory & "\status.ini", "LOCAL", "txtBrowse", txtbrowse.Text)
                     log.Info("Executing scripts before starting download.")
@@ -756,7 +756,7 @@ importcontinue:
                             log.Info("Post last time stamp proceeding")
                             ' The restore client gets "rpos6" when the product is "RPOS6.5" and
                             ' the product name unchanged otherwise.
-                            Dim ConnectPlusrestore1 As New clsRestore(IIf(GFT_ProductName = "RPOS6.5", "rpos6", GFT_ProductName), custId, customerConnectPlusToken, connectServerpath, websyncServerpath, cp_env)
+                            Dim ConnectPlusrestore1 As New clsRestore(IIf(SOLBENIA_ProductName = "RPOS6.5", "rpos6", SOLBENIA_ProductName), custId, customerConnectPlusToken, connectServerpath, websyncServerpath, cp_env)
 
                             Dim objConnect As New clsDBConn
                             objConnect.DBConnection(baseDbName, "Fiduciary")
@@ -764,7 +764,7 @@ importcontinue:
                             ' LASTRESTORETIMESTAMP is absent, or when the database version is
                             ' below 1033 for RPOS7 or below 1022 for RPOS6.5. Otherwise it records
                             ' them in that table.
-                            If objConnect.GetValueFromTbl("SELECT COUNT(*)  AS A FROM SYS.TABLES WHERE NAME ='LASTRESTORETIMESTAMP'", Nothing, True) = 0 Or (GFT_ProductName = "RPOS7" And ConnectPlusDBversion < 1033) Or (GFT_ProductName = "RPOS6.5" And ConnectPlusDBversion < 1022) Then
+                            If objConnect.GetValueFromTbl("SELECT COUNT(*)  AS A FROM SYS.TABLES WHERE NAME ='LASTRESTORETIMESTAMP'", Nothing, True) = 0 Or (SOLBENIA_ProductName = "RPOS7" And ConnectPlusDBversion < 1033) Or (SOLBENIA_ProductName = "RPOS6.5" And ConnectPlusDBversion < 1022) Then
                                 log.Info("POst Restore timestamp posting done by Instlaller due to anyone of following reason. LASTRESTORETIMESTAMP Table not exists OR Not a suitable version of base product" & ChrW(160) & " ")
                                 log.Info("ConnectPlusDBversion :" & ConnectPlusDBversion)
                                 ConnectPlusrestore1.postRestoredtimeStamp(ConnectPlusReqId, lastTimeStamp, connect_db_list)
@@ -949,7 +949,7 @@ importcontinue:
                 ' No starts the product normally.
                 If demopos Then
                     WriteIniValue(AppDomain.CurrentDomain.BaseDirectory & "webinstallerdemo.ini", "details", "InstallationPath", InstallationPath)
-                    WriteIniValue(AppDomain.CurrentDomain.BaseDirectory & "webinstallerdemo.ini", "details", "InstalledProduct", GFT_ProductName)
+                    WriteIniValue(AppDomain.CurrentDomain.BaseDirectory & "webinstallerdemo.ini", "details", "InstalledProduct", SOLBENIA_ProductName)
 
                     Dim option2 As MsgBoxResult
                     option2 = MessageBox.Show("Do you wish to show product demonstration to the customer now ?", "Instant product demonstration", MessageBoxButtons.YesNo, MessageBoxIcon.Information)

@@ -88,7 +88,7 @@ Partial Public Class frmInstaller
                     End
                 End If
                 ' An edition whose SKU ends in "CR" is accepted only when defVerticalId is 44.
-                If defVerticalId <> 44 And Right(skucode, 2) = "CR" Then
+                If defVerticalId <> 44 And Strings.Right(skucode, 2) = "CR" Then
                     MsgBox("Cash register edition is not available. Please contact EvveVo for more information", MsgBoxStyle.Information)
                     CheckValideOrderNo = False
                     Exit Function

@@ -96,14 +96,6 @@ Partial Public Class frmInstaller
     Dim InstallationisinProgress As Boolean
 
     ''' <summary>
-    ''' In a VB Dim list, the single As clause applies to every name, so each of these is a String
-    ''' array. Each stays Nothing until it is filled.
-    ''' </summary>
-    Dim tmpProdName(), tmpVersion(), tmpFcode(), tmpPGroup(),
-        tmpsetupLink(), tmpsampleDBLink(), tmpstablesetupLink(), tmpstableVersion(),
-        tmpstablesampleDBLink(), tmpPrdAlias(), tmprcmsetup() As String
-
-    ''' <summary>
     ''' Each of these outlet arrays is Nothing until populated. Code that indexes one by
     ''' selectedOutletId needs the array assigned and long enough, or it throws.
     ''' </summary>
@@ -158,6 +150,7 @@ Partial Public Class frmInstaller
         ByVal lParam As Int32) As Int32
 
     Dim baseSetupFilePath As String
+    Dim loadedVerticalList As String
 
     Dim strQry As String
     Dim cdbObj As clsDBConn
@@ -172,7 +165,7 @@ Partial Public Class frmInstaller
     ''' methods from the old instance and hooks them to the new one. Setting it to Nothing stops
     ''' event delivery.
     ''' </summary>
-    Dim WithEvents downloader As FileDownloader
+    Dim WithEvents downloader As FileDownloader = New FileDownloader(False)
     Dim totalDownloadedFiles As Integer
     Dim inc_ver As Integer
     ''' <summary>

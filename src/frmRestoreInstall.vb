@@ -103,9 +103,9 @@ Public Class frmRestoreInstall
             Else
                 doPOSTtoCRM(53, txtInstalledBy.Text.ToString)
             End If
-            If GFT_ProductName = "RPOS7" Then
+            If SOLBENIA_ProductName = "RPOS7" Then
                 restoreInstallPath = txtBrowse.Text + "\EvveVoRPOS7"
-            ElseIf GFT_ProductName = "RPOS6.5" Then
+            ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                 restoreInstallPath = txtBrowse.Text + "\EvveVoRPOS6"
             Else
                 restoreInstallPath = txtBrowse.Text + "\EvveVoDE"
@@ -240,11 +240,11 @@ Public Class frmRestoreInstall
                 restdb.restoreDb(restoreDbPath, False)
 
                 Dim dbname As String
-                If GFT_ProductName = "RPOS7" Then
+                If SOLBENIA_ProductName = "RPOS7" Then
                     dbname = "RPOS7"
-                ElseIf GFT_ProductName = "RPOS6.5" Then
+                ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                     dbname = "medishopdb"
-                ElseIf GFT_ProductName = "DE6" Then
+                ElseIf SOLBENIA_ProductName = "DE6" Then
                     dbname = "RayMedi"
                 End If
 
@@ -254,9 +254,9 @@ Public Class frmRestoreInstall
                     cdbObj.GetBlob(dbname)
                     WriteSetupLog("I", "Write blob to localdata.ini Completed.", "frmRestoreInstall", "", True)
                     Dim ProductNameHead = ""
-                    If GFT_ProductName = "RPOS7" Then
+                    If SOLBENIA_ProductName = "RPOS7" Then
                         ProductNameHead = "RPOS7PATH"
-                    ElseIf GFT_ProductName = "RPOS6.5" Then
+                    ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                         ProductNameHead = "RPOSPATH"
                     Else
                         ProductNameHead = "DEPATH"
@@ -294,9 +294,9 @@ Public Class frmRestoreInstall
                 cdbObj.GetBlob(dbname)
                 WriteSetupLog("I", "Write blob to localdata.ini Completed.", "frmRestoreInstall", "", True)
                 Dim ProductHeadName = ""
-                If GFT_ProductName = "RPOS7" Then
+                If SOLBENIA_ProductName = "RPOS7" Then
                     ProductHeadName = "RPOS7PATH"
-                ElseIf GFT_ProductName = "RPOS6.5" Then
+                ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                     ProductHeadName = "RPOSPATH"
                 Else
                     ProductHeadName = "DEPATH"
@@ -335,7 +335,7 @@ Public Class frmRestoreInstall
             PrgBarNetTrade.Visible = True
             PrgBarNetTrade.Style = ProgressBarStyle.Marquee
             PrgBarNetTrade.MarqueeAnimationSpeed = 50
-            Dim NTinstallParam As String = "/VERYSILENT" & " /PRODUCT=" & GFT_ProductName & " /TYPE=SERVER" & " /BUSINESS=ENTERPRISE" & " /norestart"
+            Dim NTinstallParam As String = "/VERYSILENT" & " /PRODUCT=" & SOLBENIA_ProductName & " /TYPE=SERVER" & " /BUSINESS=ENTERPRISE" & " /norestart"
             Dim proc As Process = Process.Start("""" & InstallationPath & "\NetTrade.exe""", NTinstallParam)
             Dim id As Integer = proc.Id
             While (Not proc.HasExited)
@@ -361,7 +361,7 @@ Public Class frmRestoreInstall
         Try
             WriteSetupLog("I", "Calling  InstallEasy_PrintandWebReporter", "frmRestoreInstall", "", True)
             If status <> True Then
-                Dim proc As Process = Process.Start(installpath, "/VERYSILENT" + " /PRODUCT=" & GFT_ProductName)
+                Dim proc As Process = Process.Start(installpath, "/VERYSILENT" + " /PRODUCT=" & SOLBENIA_ProductName)
                 Dim id As Integer = proc.Id
                 While (Not proc.HasExited)
                     Application.DoEvents()
@@ -527,28 +527,28 @@ Public Class frmRestoreInstall
 
             Dim t As New ToolTip
             Dim openFileDialog1 As New OpenFileDialog()
-            openFileDialog1.Title = "Browse the " + IIf(GFT_ProductName = "DE6", "DE", "POS") + " setup file"
+            openFileDialog1.Title = "Browse the " + IIf(SOLBENIA_ProductName = "DE6", "DE", "POS") + " setup file"
             openFileDialog1.InitialDirectory = "C:\"
             openFileDialog1.Filter = "exe files (*.exe)|*.exe"
             openFileDialog1.FilterIndex = 2
             openFileDialog1.RestoreDirectory = True
             If openFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 baseSetupFilePath = openFileDialog1.FileName
-                cmdSelectPOS.BackgroundImage = IIf(GFT_ProductName = "DE6", My.Resources.DE_Selected, My.Resources.POS_Selected)
+                cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Selected, My.Resources.POS_Selected)
                 t.SetToolTip(cmdSelectPOS, openFileDialog1.FileName)
                 Dim fv As FileVersionInfo = FileVersionInfo.GetVersionInfo(baseSetupFilePath)
                 Dim CompanyName As String = fv.FileDescription
                 If (CompanyName.ToUpper.Contains("SETUP") = False) Then
-                    MsgBox("This is not a valid setup file. Please choose any setup with version " & GFT_ProductName & _
+                    MsgBox("This is not a valid setup file. Please choose any setup with version " & SOLBENIA_ProductName & _
                            ". If you do not have, uncheck the local file option and download the same to proceed.", _
                            MsgBoxStyle.Critical)
-                    cmdSelectPOS.BackgroundImage = IIf(GFT_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
+                    cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                     t = Nothing
 
                     Exit Sub
                 End If
 
-                If GFT_ProductName = "RPOS6.5" Then
+                If SOLBENIA_ProductName = "RPOS6.5" Then
                     setup_filename = fv.FileVersion
                     If setup_filename.Contains("_") Then
                         setup_filename = Split(setup_filename, "_")(0)
@@ -562,11 +562,11 @@ Public Class frmRestoreInstall
                     'dealing with setup version
                     setup_file_version = setup_filename
 
-                ElseIf GFT_ProductName = "RPOS7" Then
+                ElseIf SOLBENIA_ProductName = "RPOS7" Then
                     setup_filename = fv.ProductVersion
                     setup_filename = setup_filename.Replace(" ", "")
                     setup_file_version = "7.0.0.RC" + setup_filename
-                ElseIf GFT_ProductName = "DE6" Then
+                ElseIf SOLBENIA_ProductName = "DE6" Then
                     setup_filename = fv.ProductVersion
                     setup_filename = setup_filename.Replace(" ", "")
 
@@ -585,42 +585,42 @@ Public Class frmRestoreInstall
                     If version <> setup_file_version Then
                         MsgBox("There is a mismatch between the ConnectPlus version and the setup version. Please use " & version & " version to proceed with installation.")
                         baseSetupFilePath = ""
-                        cmdSelectPOS.BackgroundImage = IIf(GFT_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
+                        cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                         Exit Sub
                     End If
                 End If
-                If GFT_ProductName = "RPOS6.5" Then
+                If SOLBENIA_ProductName = "RPOS6.5" Then
                     If (CompanyName.ToUpper.Contains("6.5") = False) Then
                         MsgBox("Invalid setup selection. Please verify the product", MsgBoxStyle.Critical)
                         baseSetupFilePath = ""
-                        cmdSelectPOS.BackgroundImage = IIf(GFT_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
+                        cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                         Exit Sub
                     End If
-                ElseIf GFT_ProductName = "RPOS7" Then
+                ElseIf SOLBENIA_ProductName = "RPOS7" Then
                     If (CompanyName.ToUpper.Contains("7") = False) Then
                         MsgBox("Invalid setup selection. Please verify the product", MsgBoxStyle.Critical)
                         baseSetupFilePath = ""
-                        cmdSelectPOS.BackgroundImage = IIf(GFT_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
+                        cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                         Exit Sub
                     End If
-                ElseIf GFT_ProductName = "DE6" Then
+                ElseIf SOLBENIA_ProductName = "DE6" Then
                     If (CompanyName.ToUpper.Contains("DE6") = False) Then
                         MsgBox("Invalid setup selection. Please verify the product", MsgBoxStyle.Critical)
                         baseSetupFilePath = ""
-                        cmdSelectPOS.BackgroundImage = IIf(GFT_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
+                        cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                         Exit Sub
                     End If
                 End If
 
-                If GFT_ProductName = "RPOS7" And Val(fv.ProductVersion) < 90 Or GFT_ProductName = "RPOS6.5" And Val(fv.ProductVersion) < 6583 Then
+                If SOLBENIA_ProductName = "RPOS7" And Val(fv.ProductVersion) < 90 Or SOLBENIA_ProductName = "RPOS6.5" And Val(fv.ProductVersion) < 6583 Then
 
-                    MsgBox("This installer will not support this version of the setup. Please choose any setup with version " & GFT_ProductName & " " & IIf(GFT_ProductName = "RPOS7", "RC90", "6583") & " and above." & vbCrLf & " If you do not have, uncheck the local file option and download the same to proceed.")
-                    cmdSelectPOS.BackgroundImage = IIf(GFT_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
+                    MsgBox("This installer will not support this version of the setup. Please choose any setup with version " & SOLBENIA_ProductName & " " & IIf(SOLBENIA_ProductName = "RPOS7", "RC90", "6583") & " and above." & vbCrLf & " If you do not have, uncheck the local file option and download the same to proceed.")
+                    cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                     t = Nothing
                     Exit Sub
                 End If
             Else
-                cmdSelectPOS.BackgroundImage = IIf(GFT_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
+                cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                 t = Nothing
             End If
         Catch ex As Exception
@@ -847,11 +847,11 @@ Public Class frmRestoreInstall
         Iname.WriteLine("App.webappname=WebReporter")
         Iname.WriteLine("Is_weborder=0")
         Dim baseproduct As String = ""
-        If GFT_ProductName = "RPOS6.5" Then
+        If SOLBENIA_ProductName = "RPOS6.5" Then
             baseproduct = "RPOS6"
             TracDbName = "RPOSTRACDB"
 
-        ElseIf GFT_ProductName = "RPOS7" Then
+        ElseIf SOLBENIA_ProductName = "RPOS7" Then
             baseproduct = "RPOS7"
             TracDbName = "RPOS7TRACDB"
         Else
@@ -872,11 +872,11 @@ Public Class frmRestoreInstall
 
     Private Sub stop_WebReporter()
         Dim WebReporter As String = ""
-        If GFT_ProductName = "RPOS7" Then
+        If SOLBENIA_ProductName = "RPOS7" Then
             WebReporter = "EvveVoRPOS7WRP"
-        ElseIf GFT_ProductName = "RPOS6" Then
+        ElseIf SOLBENIA_ProductName = "RPOS6" Then
             WebReporter = "EvveVoRPOS6WRP"
-        ElseIf GFT_ProductName = "DE" Then
+        ElseIf SOLBENIA_ProductName = "DE" Then
             WebReporter = "EvveVoDEWRP"
         End If
         Shell("net stop " & WebReporter, vbHide, True, 500000)
@@ -904,9 +904,9 @@ Public Class frmRestoreInstall
             Dim cdbObj As New clsDBConn
             cdbObj.DBConnection(basedatabaseName, "SA_PASSWORD_PLACEHOLDER")
             Dim Ddt As New DataTable
-            If GFT_ProductName = "RPOS7" Then
+            If SOLBENIA_ProductName = "RPOS7" Then
                 Ddt = cdbObj.GetDataTable("select msm_shop_name,MSM_RAD_LIC_NO,MSM_COUNTRY,MSM_STATE_CODE,MSM_GSTNO,MSM_EMAIL,MSM_SHOP_TEL,MSM_SHOP_PINCODE,MSM_SHOP_LICENCE_NO1,MSM_SHOP_LICENCE_NO2, MSM_SHOP_CST_NO,MSM_SHOP_ADDR1,MSM_SHOP_ADDR2,MSM_SHOP_ADDR3,MSM_SHOP_FAX_NO,MSM_WEB,MSM_BEG_DT,MSM_RAD_NARRA1 from med_shop_mast", Nothing)
-            ElseIf GFT_ProductName = "RPOS6" Then
+            ElseIf SOLBENIA_ProductName = "RPOS6" Then
                 Ddt = cdbObj.GetDataTable("select msm_shop_name,MSM_RAD_LIC_NO,MSM_COUNTRY,MSM_STATE_CODE,MSM_GSTNO,MSM_EMAIL,MSM_SHOP_TEL,MSM_SHOP_LICENCE_NO1,MSM_SHOP_LICENCE_NO2, MSM_SHOP_CST_NO,MSM_SHOP_ADDR1,MSM_SHOP_ADDR2,MSM_SHOP_ADDR3,MSM_SHOP_FAX_NO,MSM_WEB,MSM_BEG_DT,MSM_RAD_NARRA1 from med_shop_mast", Nothing)
             Else
                 Ddt = cdbObj.GetDataTable("select msm_shop_name,MSM_RAD_LIC_NO,MSM_COUNTRY,MSM_STATE_CODE,MSM_GSTNO,MSM_SHOP_TEL,MSM_SHOP_LICENCE_NO1,MSM_SHOP_LICENCE_NO2, MSM_SHOP_CST_NO,MSM_SHOP_ADDR1,MSM_SHOP_ADDR2,MSM_SHOP_ADDR3,MSM_SHOP_FAX_NO,MSM_BEG_DT,MSM_RAD_NARRA1 from med_shop_mast", Nothing)
@@ -936,13 +936,13 @@ Public Class frmRestoreInstall
                     Finyear = ""
                 End If
                 Naration = IIf(IsDBNull(sql_dr.Item("MSM_RAD_NARRA1")), "", sql_dr.Item("MSM_RAD_NARRA1"))
-                If GFT_ProductName = "RPOS7" Then
+                If SOLBENIA_ProductName = "RPOS7" Then
                     webisteAddress = IIf(IsDBNull(sql_dr.Item("MSM_WEB")), "", sql_dr.Item("MSM_WEB"))
                     Emailid = IIf(IsDBNull(sql_dr.Item("MSM_EMAIL")), "", sql_dr.Item("MSM_EMAIL"))
                     Pincode = IIf(IsDBNull(sql_dr.Item("MSM_SHOP_PINCODE")), "", sql_dr.Item("MSM_SHOP_PINCODE"))
-                ElseIf GFT_ProductName = "RPOS6" Then
+                ElseIf SOLBENIA_ProductName = "RPOS6" Then
                     Pincode = ""
-                ElseIf GFT_ProductName = "DE6" Then
+                ElseIf SOLBENIA_ProductName = "DE6" Then
                     webisteAddress = ""
                     Emailid = ""
                     Pincode = ""
@@ -994,7 +994,7 @@ Public Class frmRestoreInstall
             FileOpen(1, InstallationPath + "\Installed.ini", OpenMode.Output)
 
             If (is_Reinstall = False) Then
-                If (GFT_ProductName = "RPOS7") Then
+                If (SOLBENIA_ProductName = "RPOS7") Then
                     PrintLine(1, "ShopName-" & IIf(ServerType = "S", UCase(businessName), ""))
                     PrintLine(1, "LicNo-.")
                     PrintLine(1, "Corporate-" & IIf(ServerType = "S", UCase(corparateName), ""))
@@ -1045,7 +1045,7 @@ Public Class frmRestoreInstall
                         PrintLine(1, "Billprintmsg-" & Trim(billMessage))
                         PrintLine(1, "TranYearList-")
                     End If
-                ElseIf GFT_ProductName = "RPOS6.5" Then
+                ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                     PrintLine(1, "ShopName-" & IIf(ServerType = "S", UCase(businessName), ""))
                     PrintLine(1, "LicNo-.")
                     PrintLine(1, "Corporate-" & IIf(ServerType = "S", UCase(corparateName), ""))
@@ -1097,7 +1097,7 @@ Public Class frmRestoreInstall
                         PrintLine(1, "Billprintmsg-" & Trim(billMessage))
                         PrintLine(1, "TranYearList-")
                     End If
-                ElseIf GFT_ProductName = "DE6" Or GFT_ProductName = "DE5" Then
+                ElseIf SOLBENIA_ProductName = "DE6" Or SOLBENIA_ProductName = "DE5" Then
                     PrintLine(1, "ShopName-" & UCase(businessName))
                     PrintLine(1, "LicNo-.")
                     PrintLine(1, "Corporate-" & UCase(corparateName))

@@ -1041,8 +1041,8 @@ Public Class frmbrowsedb
         Dim x As Integer = (downloader.TotalProgress Mod 1000)
         If x <> 0 Then
             'this code is to reduce double value progress
-            prg.Value = downloader.Progress(0)
-            lblprg.Text = String.Format("Downloaded {0} of {1} ({2}%) - ({3})", FileDownloader.FormatSizeBinary(downloader.TotalProgress, 2), FileDownloader.FormatSizeBinary(downloader.TotalSize, 2), downloader.Progress(0), strBytesPerSecond)
+            prg.Value = downloader(0)
+            lblprg.Text = String.Format("Downloaded {0} of {1} ({2}%) - ({3})", FileDownloader.FormatSizeBinary(downloader.TotalProgress, 2), FileDownloader.FormatSizeBinary(downloader.TotalSize, 2), downloader(0), strBytesPerSecond)
         End If
     End Sub
 

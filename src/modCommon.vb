@@ -142,7 +142,7 @@ Module modCommon
     Public defVerticalName As String
     Public VerticalId As Short
     Public VerticalName As String
-    Public GFT_ProductName As String
+    Public SOLBENIA_ProductName As String
     Public LicTypeFLG As Integer = 1
     Public postToCRM As PostIssuesToSAM
     Public avTranYearList As List(Of String)
