@@ -3,10 +3,11 @@ Imports System.Reflection
 ''' <summary>
 ''' What the program needs around it in a test: the vendor server stand-in, reached through the
 ''' proxy setting as the README's start command does, and the Windows registry values it reads.
-''' Modal message boxes the program shows during an action are answered and recorded.
+''' Modal dialogs the program shows during an action are answered and their texts recorded.
 ''' </summary>
 Public Module Program
     Private server As Global.VendorServer.VendorServer
+    Private globals As Dictionary(Of FieldInfo, Object)
     Public Messages As New List(Of String)
 
     Public Function Vendor() As Global.VendorServer.VendorServer
@@ -19,28 +20,40 @@ Public Module Program
         Return server
     End Function
 
+    Private ReadOnly handled As New HashSet(Of Form)
+    Private responder As Func(Of Form, Boolean)
+    Private answer As DialogResult = DialogResult.OK
+
     ''' <summary>
-    ''' Runs the action; every message box or dialog it opens is answered with OK (or, for a Yes/No
-    ''' box, the given answer) and its text kept in Messages.
+    ''' While the form lives, every dialog the program opens has its text kept in Messages and is
+    ''' answered: by the responder of Answering, or else with OK.
     ''' </summary>
-    Public Sub Answering(action As Action, Optional answer As DialogResult = DialogResult.OK)
-        Dim known As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+    Private Sub AnswerDialogsOf(form As Form)
         Dim timer As New Timer() With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If Not known.Contains(f) AndAlso f.Modal Then
-                                           known.Add(f)
+                                       If f.Modal AndAlso f.Visible AndAlso handled.Add(f) Then
                                            Messages.Add(DialogText(f))
-                                           f.DialogResult = answer
+                                           Console.WriteLine("           dialog: " & Messages.Last())
+                                           Dim respond As Func(Of Form, Boolean) = responder, result As DialogResult = answer
+                                           ' Answered from the dialog's own loop, so that a dialog the answer opens is seen in turn.
+                                           f.BeginInvoke(Sub() If respond Is Nothing OrElse Not respond(f) Then f.DialogResult = result)
                                        End If
                                    Next
                                End Sub
+        AddHandler form.Disposed, Sub() timer.Dispose()
         timer.Start()
+    End Sub
+
+    ''' <summary>Runs the action, answering its dialogs with the given answer or the respond function.</summary>
+    Public Sub Answering(action As Action, Optional answer As DialogResult = DialogResult.OK, Optional respond As Func(Of Form, Boolean) = Nothing)
+        Program.answer = answer
+        responder = respond
         Try
             action()
         Finally
-            timer.Stop()
-            timer.Dispose()
+            Program.answer = DialogResult.OK
+            responder = Nothing
         End Try
     End Sub
 
@@ -49,13 +62,38 @@ Public Module Program
         Return If(field IsNot Nothing, CStr(field.GetValue(f)), f.Text)
     End Function
 
+    ''' <summary>
+    ''' The program's module-level and shared values as a new process starts with them: taken the
+    ''' first time, put back before every later start.
+    ''' </summary>
+    Private Sub FreshGlobals()
+        Dim fields = GetType(frmInstaller).Assembly.GetTypes().
+            Where(Function(t) t Is GetType(frmInstaller) OrElse t.IsDefined(GetType(Microsoft.VisualBasic.CompilerServices.StandardModuleAttribute), False)).
+            SelectMany(Function(t) t.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)).
+            Where(Function(f) Not f.IsLiteral AndAlso Not f.IsInitOnly)
+        If globals Is Nothing Then
+            globals = fields.ToDictionary(Function(f) f, Function(f) f.GetValue(Nothing))
+        Else
+            For Each pair In globals
+                pair.Key.SetValue(Nothing, pair.Value)
+            Next
+        End If
+    End Sub
+
     ''' <summary>frmInstaller started as the program starts it, its Load run.</summary>
     Public Function StartInstaller() As frmInstaller
         Vendor()
+        FreshGlobals()
         Messages.Clear()
         Dim form As New frmInstaller()
-        Answering(Sub() form.Show())
+        AnswerDialogsOf(form)
+        form.Show()
         Application.DoEvents()
         Return form
+    End Function
+
+    ''' <summary>Calls one of the form's own members that is not public.</summary>
+    Public Function CallPrivate(target As Object, name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 End Module

@@ -7,26 +7,53 @@ Imports Xunit.Runners
 ''' frmInstaller_Load finds the seven it counts; it ends with xunit's summary line.
 ''' </summary>
 Public Module TestHost
+    Private total, passed, failed, skipped As Integer
+    Private current As String
+    Private finished As Boolean
+
+    Private Sub Summary(errors As Integer)
+        Console.WriteLine("   Setup.Tests  Total: {0}, Errors: {1}, Failed: {2}, Skipped: {3}", total, errors, failed, skipped)
+    End Sub
+
     Public Function Main(args As String()) As Integer
-        Dim total, failed, skipped As Integer
         Dim done As New ManualResetEvent(False)
-        Using runner As AssemblyRunner = AssemblyRunner.WithoutAppDomain(GetType(TestHost).Assembly.Location)
-            runner.OnTestPassed = Sub(info) Console.WriteLine("    [PASS] " & info.TestDisplayName)
-            runner.OnTestSkipped = Sub(info) Console.WriteLine("    [SKIP] " & info.TestDisplayName)
-            runner.OnTestFailed = Sub(info) Console.WriteLine("    [FAIL] " & info.TestDisplayName & vbLf & info.ExceptionMessage & vbLf & info.ExceptionStackTrace)
-            runner.OnExecutionComplete = Sub(info)
-                                             total = info.TotalTests
-                                             failed = info.TestsFailed
-                                             skipped = info.TestsSkipped
-                                             done.Set()
-                                         End Sub
-            runner.Start(New AssemblyRunnerStartOptions With {.Parallel = False})
-            done.WaitOne()
-            While runner.Status <> AssemblyRunnerStatus.Idle
-                Thread.Sleep(50)
-            End While
-        End Using
-        Console.WriteLine("   Setup.Tests  Total: {0}, Errors: 0, Failed: {1}, Skipped: {2}", total, failed, skipped)
+        ' The program ends the process (End) on its error paths: that is reported as an error.
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                            If finished Then Return
+                                                            Console.WriteLine("    [END ] the program ended the process during " & current)
+                                                            total = passed + failed + skipped + 1
+                                                            Summary(1)
+                                                            Environment.ExitCode = 1
+                                                        End Sub
+        ' Not disposed: its worker still waits on its handles after it reports Idle.
+        Dim runner As AssemblyRunner = AssemblyRunner.WithoutAppDomain(GetType(TestHost).Assembly.Location)
+        runner.OnTestStarting = Sub(info)
+                                    current = info.TestDisplayName
+                                    Console.WriteLine("    [....] " & current)
+                                End Sub
+        runner.OnTestPassed = Sub(info)
+                                  passed += 1
+                                  Console.WriteLine("    [PASS] " & info.TestDisplayName)
+                              End Sub
+        runner.OnTestSkipped = Sub(info)
+                                   skipped += 1
+                                   Console.WriteLine("    [SKIP] " & info.TestDisplayName)
+                               End Sub
+        runner.OnTestFailed = Sub(info)
+                                  failed += 1
+                                  Console.WriteLine("    [FAIL] " & info.TestDisplayName & vbLf & info.ExceptionMessage & vbLf & info.ExceptionStackTrace)
+                              End Sub
+        runner.OnExecutionComplete = Sub(info)
+                                         total = info.TotalTests
+                                         done.Set()
+                                     End Sub
+        runner.Start(New AssemblyRunnerStartOptions With {.Parallel = False})
+        done.WaitOne()
+        While runner.Status <> AssemblyRunnerStatus.Idle
+            Thread.Sleep(50)
+        End While
+        finished = True
+        Summary(0)
         ' Exit at once: Mono aborts when it shuts down threads that the program's forms left behind.
         Environment.Exit(If(failed = 0 And total > 0, 0, 1))
         Return 1
