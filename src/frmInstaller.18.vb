@@ -81,7 +81,6 @@ Partial Public Class frmInstaller
                 Next
             ElseIf IsSQLAvailable() = 0 And File.Exists(sqlsetupPath) Then
                 RunSetupAndWait(sqlsetupPath, "/QS /IACCEPTSQLSERVERLICENSETERMS /ACTION=Install /FEATURES=SQL /INSTANCENAME=SOLBENIA /SQLSVCSTARTUPTYPE=Automatic /ADDCURRENTUSERASSQLADMIN /SECURITYMODE=SQL /SAPWD=""Fiduciary"" /TCPENABLED=1 /NPENABLED=1")
-                sqlinstalled = 1
             End If
             If EvaluationMode = "live" AndAlso IsSQLRunningCondition() = False Then
                 WriteSetupLog("I", "SQL is not running", "frmSetupWizard", "Installation", True)

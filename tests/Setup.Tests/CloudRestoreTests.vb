@@ -3,7 +3,7 @@ Imports System.IO.Compression
 ''' <summary>
 ''' The cloud backup download: the parts of the backup come from the cloud server (stand-in),
 ''' five at a time with their own MD5, are merged in part order and checked against the
-''' backup's MD5.
+''' backup's MD5. The database list the restore leaves behind is read back as a resume does.
 ''' </summary>
 Public Class CloudRestoreTests
     <Fact>
@@ -18,6 +18,10 @@ Public Class CloudRestoreTests
             Directory.CreateDirectory(Path.Combine(InstallationPath, "CloudDirectory"))
             Dim cloud As New ConnectPlusRestore.clsRestore(ProductAlias, custId, customerConnectPlusToken, connectServerpath, websyncServerpath, cp_env)
             Dim requestId As Long = cloud.initRestore("7.0.0.RC95", "New machine")
+            cloud.getDatabaseList("7.0.0.RC95", InstallationPath)
+            frmInstaller.connect_db_list = Nothing
+            form.getConnectDbList()
+            Assert.Equal({"2025", "2026"}, frmInstaller.connect_db_list.Single(Function(db) db.DBType = "TRAC").tranYears)
             Dim backup As KeyValuePair(Of Boolean, String) = cloud.checkRestoreBackupSts(requestId)
             Assert.True(backup.Key)
 
