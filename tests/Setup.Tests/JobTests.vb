@@ -103,4 +103,21 @@ Public Class JobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AnEmployeeChoosesTheProductAndItsVerticals()
+        Using form As frmInstaller = StartInstaller()
+            form.txtCustId.Text = "2001"
+            form.txtContactinfo.Text = "9000000001"
+            form.chkLicense.Checked = True
+            Answering(Sub() form.cmdNext.PerformClick())
+            Assert.True(form.framEdition.Visible)
+            Assert.Equal({"Pharmacy", "Retail"}, form.cmbMacro.Items.Cast(Of String))
+
+            form.cmbMacro.SelectedItem = "Retail"
+
+            Assert.Equal("RPOS6.5", SOLBENIA_ProductName)
+            Assert.Equal({"Supermarket", "Apparel and Footwear", "Service"}, form.pnlVertical.Controls.OfType(Of RadioButton).Select(Function(r) r.Text))
+            Assert.True(form.RbGOLive.Checked)
+        End Using
+    End Sub
 End Class
