@@ -105,7 +105,7 @@ Public Class VendorServer
             Case "/license_module/get_root_order.php"
                 Return Utf8("")
             Case "/license_module/get_latest_version_url.php"
-                Return Utf8(LatestVersion(q("customer_id"), q("product_code"), host).ToString())
+                Return Utf8(LatestVersion(q("customer_id"), q("product_code")).ToString())
             Case "/post_to_crm.php"
                 Return Utf8("Recorded" & vbCrLf & "Header = " & Received.Count)
             Case "/service/process_the_request.php"
@@ -154,7 +154,7 @@ Public Class VendorServer
         Return xml.ToString()
     End Function
 
-    Private Function LatestVersion(customerId As String, productCode As String, host As String) As JObject
+    Private Function LatestVersion(customerId As String, productCode As String) As JObject
         Dim c As JObject = Customer(customerId)
         Dim product As JProperty = CType(Data("products.json"), JObject).Properties().FirstOrDefault(Function(p) CStr(p.Value("fcode")) = productCode)
         If c Is Nothing OrElse product Is Nothing OrElse Not c("products").Any(Function(p) CStr(p) = product.Name) Then
