@@ -9,8 +9,7 @@ Partial Public Class frmInstaller
     ''' <summary>
     ''' Queues what Start Installation needs into the chosen folder: the product setup (unless an
     ''' own setup was chosen), SQL Server when it is missing (LocalDB and its native client for a
-    ''' demo), and the print designer and web reporter. downloader_Completed then calls
-    ''' Installation; with nothing to fetch, Installation runs at once.
+    ''' demo), and the web reporter. downloader_Completed then calls Installation.
     ''' </summary>
     Public Sub downloadProduct()
         Try
@@ -19,7 +18,11 @@ Partial Public Class frmInstaller
             With downloader
                 .Files.Clear()
                 .LocalDirectory = txtbrowse.Text
-                If chkDownload.Checked = False And SetupLink <> "" Then
+                If chkDownload.Checked = False Then
+                    If SetupLink = "" Then
+                        MsgBox("The server version " & version & " is not available for download right now. If you have the setup in local machine, kindly browse and proceed the same.", MsgBoxStyle.Information)
+                        End
+                    End If
                     .Files.Add(New FileDownloader.FileInfo(SetupLink, SetupName))
                 End If
                 If EvaluationMode <> "live" Then
@@ -29,18 +32,13 @@ Partial Public Class frmInstaller
                     .Files.Add(New FileDownloader.FileInfo(IIf(x86, SQLsetuplink_X86, SQLsetuplink_X64), "SqlSetup.exe"))
                     sqlsetupPath = txtbrowse.Text & "\SqlSetup.exe"
                 End If
-                If print_link <> "" Then .Files.Add(New FileDownloader.FileInfo(print_link, "Easy_print.exe"))
                 If web_ReporterLink <> "" Then .Files.Add(New FileDownloader.FileInfo(web_ReporterLink, "web_reporter.exe"))
                 For Each f As FileDownloader.FileInfo In .Files
                     If File.Exists(txtbrowse.Text & "\" & f.Destination) Then File.Delete(txtbrowse.Text & "\" & f.Destination)
                 Next
                 WriteSetupLog("I", "Downloading " & .Files.Count & " file(s) into " & txtbrowse.Text, "frmSetupWizard", "downloadProduct", True)
-                If .Files.Count = 0 Then
-                    Installation()
-                Else
-                    .SupportsProgress = True
-                    .Start()
-                End If
+                .SupportsProgress = True
+                .Start()
             End With
         Catch ex As Exception
             WriteSetupLog("E", ex.Message, "frmSetupWizard", "downloadProduct", True)
@@ -63,9 +61,9 @@ Partial Public Class frmInstaller
     End Sub
 
     ''' <summary>
-    ''' Installs what downloadProduct fetched: SQL Server (or LocalDB for a demo), then the product
-    ''' setup. A clone reinstall then restores the clone; otherwise Next goes on to the business
-    ''' details.
+    ''' Installs what downloadProduct fetched: SQL Server (or LocalDB for a demo), whose connection
+    ''' a live installation then tests, and the product setup. A clone reinstall then restores the
+    ''' clone; otherwise Next goes on to the business details.
     ''' </summary>
     Public Sub Installation()
         Try
@@ -79,17 +77,26 @@ Partial Public Class frmInstaller
                         RunSetupAndWait("msiexec", "/i """ & txtbrowse.Text & "\" & msi & """ /qn IACCEPTSQLLOCALDBLICENSETERMS=YES IACCEPTSQLNCLILICENSETERMS=YES")
                     End If
                 Next
-            ElseIf IsSQLAvailable() = 0 And File.Exists(sqlsetupPath) Then
-                RunSetupAndWait(sqlsetupPath, "/QS /IACCEPTSQLSERVERLICENSETERMS /ACTION=Install /FEATURES=SQL /INSTANCENAME=SOLBENIA /SQLSVCSTARTUPTYPE=Automatic /ADDCURRENTUSERASSQLADMIN /SECURITYMODE=SQL /SAPWD=""Fiduciary"" /TCPENABLED=1 /NPENABLED=1")
+            Else
+                If IsSQLAvailable() = 0 And File.Exists(sqlsetupPath) Then
+                    RunSetupAndWait(sqlsetupPath, "/QS /IACCEPTSQLSERVERLICENSETERMS /ACTION=Install /SKIPRULES=RebootRequiredCheck /FEATURES=SQL,AS,RS,IS,Tools /INSTANCENAME=SOLBENIA /SQLSVCACCOUNT=""NT AUTHORITY\NETWORK SERVICE"" /SQLCOLLATION=""SQL_Latin1_General_CP1_CI_AS"" /SQLSVCSTARTUPTYPE=Automatic /ADDCURRENTUSERASSQLADMIN /ENABLERANU=1 /HIDECONSOLE /SECURITYMODE=SQL /SAPWD=""Fiduciary"" /AGTSVCSTARTUPTYPE=Manual /NPENABLED=1 /TCPENABLED=1")
+                End If
+                Shell(Environment.SystemDirectory & "\sc.exe config MSSQL$SOLBENIA type= own type= interact", AppWinStyle.Hide)
+                WriteSetupLog("I", "SQL Interact configuration enabled", "frmSetupWizard", "Installation", True)
+                If IsSQLRunningCondition() = False Then
+                    WriteSetupLog("I", "SQL is not running", "frmSetupWizard", "Installation", True)
+                    End
+                End If
+                cdbObj = New clsDBConn
+                If cdbObj.testConnection("master", "Fiduciary") = False Then
+                    MsgBox("Sql installation is not done properly [Please check the SQL 'SOLBENIA' instance username & password]. Kindly verify the sql installation log and try the same", MsgBoxStyle.Critical)
+                    WriteSetupLog("I", "Sql installation is not done properly. Kindly verify the sql installation log and try the same", "frmInstaller", "Installation", True)
+                    End
+                End If
             End If
-            If EvaluationMode = "live" AndAlso IsSQLRunningCondition() = False Then
-                WriteSetupLog("I", "SQL is not running", "frmSetupWizard", "Installation", True)
-                End
-            End If
-            If InstallType <> "SWITCHTOLIVE" And InstallType <> "REINSTALL" And File.Exists(baseSetupFilePath) Then
+            If InstallType <> "SWITCHTOLIVE" And File.Exists(baseSetupFilePath) Then
                 lblInstallInfo.Visible = True
                 RunSetupAndWait(baseSetupFilePath, "/VERYSILENT /NORESTART /DIR=""" & InstallationPath & """ /INSTALL=AUTO")
-                isPosAlreadyNotInsalled = True
             End If
             If InstallType = "REINSTALL" Then
                 call_Reinstallation()
@@ -132,7 +139,7 @@ Partial Public Class frmInstaller
                 Application.DoEvents()
             End While
         Catch ex As Exception
-            WriteSetupLog("I", ex.Message, "frmSetupWizard", "InstallEasy_PrintandWebReporter", True)
+            WriteSetupLog("E", ex.Message, "frmSetupWizard", "InstallEasy_PrintandWebReporter", True)
         End Try
     End Sub
 
@@ -160,7 +167,8 @@ Partial Public Class frmInstaller
 
     ''' <summary>
     ''' Restores each database that the clone's list file names (one a line) from folder\name.bak,
-    ''' both under InstallationPath.
+    ''' both under InstallationPath, with the data and log files the backup lists (RESTORE
+    ''' FILELISTONLY) moved under InstallationPath\database.
     ''' </summary>
     Public Sub restoreDB(ByVal folder As String, ByVal listFile As String)
         Dim listPath As String = InstallationPath & "\" & listFile
@@ -168,13 +176,29 @@ Partial Public Class frmInstaller
             WriteSetupLog("I", listPath & " not found", "frmSetupWizard", "restoreDB", True)
             Exit Sub
         End If
-        For Each dbName As String In File.ReadAllLines(listPath)
-            If dbName.Trim <> "" Then
-                WriteSetupLog("I", "Restoring database " & dbName.Trim, "frmSetupWizard", "restoreDB", True)
-                ExecuteMasterCommand("DECLARE @sql nvarchar(max) = N'RESTORE DATABASE ' + QUOTENAME(@name) + N' FROM DISK = @file WITH REPLACE'; EXEC sp_executesql @sql, N'@file nvarchar(4000)', @file",
-                                     "@name", dbName.Trim, "@file", InstallationPath & "\" & folder & "\" & dbName.Trim & ".bak")
-            End If
-        Next
+        Try
+            For Each dbName As String In File.ReadAllLines(listPath)
+                If dbName.Trim <> "" Then
+                    Dim backupFile As String = InstallationPath & "\" & folder & "\" & dbName.Trim & ".bak"
+                    WriteSetupLog("I", "Restoring database " & dbName.Trim, "frmSetupWizard", "restoreDB", True)
+                    Dim cdb As New clsDBConn
+                    cdb.DBConnection("master", "Fiduciary")
+                    Dim backupFiles As New DataTable
+                    Using cmd As New SqlCommand("RESTORE FILELISTONLY FROM DISK = @file WITH FILE = 1", cdb.ConnObj)
+                        cmd.Parameters.AddWithValue("@file", backupFile)
+                        Using adapter As New SqlDataAdapter(cmd)
+                            adapter.Fill(backupFiles)
+                        End Using
+                    End Using
+                    Dim dataName As String = backupFiles.Rows(0)("LogicalName"), logName As String = backupFiles.Rows(1)("LogicalName")
+                    ExecuteMasterCommand("RESTORE DATABASE @name FROM DISK = @file WITH MOVE @data TO @mdf, MOVE @log TO @ldf, REPLACE",
+                                         "@name", dbName.Trim, "@file", backupFile, "@data", dataName, "@mdf", InstallationPath & "\database\" & dataName & ".mdf",
+                                         "@log", logName, "@ldf", InstallationPath & "\database\" & logName & ".ldf")
+                End If
+            Next
+        Catch ex As Exception
+            WriteSetupLog("E", ex.Message, "frmSetupWizard", "restoreDB", True)
+        End Try
     End Sub
 
     ''' <summary>
@@ -216,12 +240,22 @@ Partial Public Class frmInstaller
     ''' </summary>
     Public Sub ExecuteLicenseInfo()
         Try
+            ' The licence name gives the checksum and the licence type, as in call_Reinstallation.
+            Dim licenceChecksum As String = "XpyEpuWqZoIAfhPbja8l1YC2lVcJsy9y", licenceType As String = "30DAYS"
+            If Trim(UCase(LicName)) = "PERPETUAL" Then
+                licenceChecksum = "RA62LcLQH4lxLzK0q1djMg==" : licenceType = "PERPETUAL"
+            ElseIf Trim(UCase(LicName)) = "SUBSCRIPTION" Then
+                licenceChecksum = "lzkbBjPkjppHLUE/WuCVXw==" : licenceType = "SUBSCRIPTION"
+            End If
             Dim cdb As New clsDBConn
             cdb.DBConnection(baseDbName, "Fiduciary")
-            Using cmd As New SqlCommand("UPDATE MED_SHOP_MAST SET MSM_LIC_URL = @url, MSM_LIC_NOTE = @note, MSM_CUSTOMERID = @custid, MSM_FULFIL_ID = @fulfil, MSM_RAD_LIC_NO = @orderno, " &
+            Using cmd As New SqlCommand("UPDATE MED_SHOP_MAST SET MSM_LIC_URL = @url, MSM_LIC_VALUE = @licvalue, Msm_Fwid = @fwid, MSM_SUBSC_LIC = @subsclic, MSM_LIC_NOTE = @note, MSM_CUSTOMERID = @custid, MSM_FULFIL_ID = @fulfil, MSM_RAD_LIC_NO = @orderno, " &
                                         "MSM_PROD_CODE = @sku, MSM_VALID_FOR = @valid, Msm_Total_Ncl = @ncl, Msm_Ncl = @ncl, Msm_Grace = @grace, msm_subscription_value = @lictype, " &
                                         "Msm_Exp_Dt = @expiry, MSM_SHOP_NAME = @shop, Msm_ins_Dt = @insdate, MSM_STATUS = @status", cdb.ConnObj)
                 cmd.Parameters.AddWithValue("@url", licenseurl & "")
+                cmd.Parameters.AddWithValue("@licvalue", licenceChecksum)
+                cmd.Parameters.AddWithValue("@fwid", fnencrypt(hdd_id & "", "<ENCRYPTION_KEY>"))
+                cmd.Parameters.AddWithValue("@subsclic", fnencrypt(licenceType, "<ENCRYPTION_KEY>"))
                 cmd.Parameters.AddWithValue("@note", licenseNote & "")
                 cmd.Parameters.AddWithValue("@custid", custId & "")
                 cmd.Parameters.AddWithValue("@fulfil", FullfillMentNo & "")
@@ -257,21 +291,15 @@ Partial Public Class frmInstaller
     End Function
 
     ''' <summary>
-    ''' action "stop" or "start"; waits up to two minutes for the service to get there.
+    ''' action "stop" stops the named Windows service unless it is stopped already.
     ''' </summary>
     Public Sub ManageWindowsService(ByVal name As String, ByVal action As String)
         Try
             Using service As New ServiceController(name)
-                If action = "stop" And service.Status <> ServiceControllerStatus.Stopped Then
-                    service.Stop()
-                    service.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromMinutes(2))
-                ElseIf action = "start" And service.Status <> ServiceControllerStatus.Running Then
-                    service.Start()
-                    service.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromMinutes(2))
-                End If
+                If action = "stop" And service.Status <> ServiceControllerStatus.Stopped Then service.Stop()
             End Using
         Catch ex As Exception
-            WriteSetupLog("I", ex.Message, "frmSetupWizard", "ManageWindowsService", True)
+            WriteSetupLog("E", ex.Message, "frmSetupWizard", "ManageWindowsService", True)
         End Try
     End Sub
 
@@ -284,6 +312,7 @@ Partial Public Class frmInstaller
                 Try
                     If nic.GetIPProperties().GetIPv4Properties().IsDhcpEnabled = False Then Return True
                 Catch ex As Exception
+                    WriteSetupLog("I", nic.Name & ": " & ex.Message, "frmSetupWizard", "Is_Static_LAN_IP", True)
                 End Try
             End If
         Next
@@ -307,64 +336,116 @@ Partial Public Class frmInstaller
     End Sub
 
     Private Sub chkDownload_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDownload.CheckedChanged
-        is_ihavesetup_enabled = chkDownload.Checked
-        cmdSelectPOS.Visible = chkDownload.Checked And InstallType <> "SWITCHTOLIVE"
-        cmdSelectSQL.Visible = chkDownload.Checked And sqlinstalled = 0
-        If chkDownload.Checked = False Then
-            baseSetupFilePath = ""
-            sqlsetupPath = ""
-        End If
-    End Sub
-
-    Private Sub cmdSelectPOS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectPOS.Click
-        Using openFD As New OpenFileDialog
-            openFD.Title = "Browse the " & IIf(SOLBENIA_ProductName = "DE6", "DE", "POS") & " setup file"
-            openFD.Filter = "exe files (*.exe)|*.exe"
-            If openFD.ShowDialog() = DialogResult.OK Then SelectOwnSetup(openFD.FileName)
-        End Using
+        Try
+            is_ihavesetup_enabled = chkDownload.Checked
+            cmdSelectPOS.Visible = chkDownload.Checked And InstallType <> "SWITCHTOLIVE"
+            cmdSelectSQL.Visible = chkDownload.Checked And sqlinstalled = 0
+            If chkDownload.Checked = False Then
+                baseSetupFilePath = ""
+                sqlsetupPath = ""
+            End If
+        Catch ex As Exception
+            WriteSetupLog("E", ex.Message, "frmSetupWizard", "chkDownload.CheckedChanged", True)
+        End Try
     End Sub
 
     ''' <summary>
-    ''' Takes an own product setup when its description names a setup; refuses it otherwise.
+    ''' Takes the own product setup chosen: a setup of this product, of the version the server
+    ''' gives (kept in setup_file_version for the licence library), RC90 / 6583 or later.
     ''' </summary>
-    Private Function SelectOwnSetup(ByVal fileName As String) As Boolean
-        Dim description As String = FileVersionInfo.GetVersionInfo(fileName).FileDescription & ""
-        If description.ToUpper.Contains("SETUP") = False Then
-            MsgBox("This is not a valid setup file. Please choose any setup with version " & SOLBENIA_ProductName & ". If you do not have, uncheck the local file option and download the same to proceed.", MsgBoxStyle.Critical)
+    Private Sub cmdSelectPOS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectPOS.Click
+        Try
             baseSetupFilePath = ""
             cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
-            Return False
-        End If
-        baseSetupFilePath = fileName
-        is_ihavesetup_enabled = True
-        cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Selected, My.Resources.POS_Selected)
-        tt.SetToolTip(cmdSelectPOS, fileName)
-        Return True
-    End Function
+            Using openFD As New OpenFileDialog
+                openFD.Title = "Browse the " & IIf(SOLBENIA_ProductName = "DE6", "DE", "POS") & " setup file"
+                openFD.Filter = "exe files (*.exe)|*.exe"
+                If openFD.ShowDialog() <> DialogResult.OK Then Exit Sub
+                Dim fv As FileVersionInfo = FileVersionInfo.GetVersionInfo(openFD.FileName)
+                Dim description As String = (fv.FileDescription & "").ToUpper
+                If description.Contains("SETUP") = False Then
+                    MsgBox("This is not a valid setup file. Please choose any setup with version " & SOLBENIA_ProductName & ". If you do not have, uncheck the local file option and download the same to proceed.", MsgBoxStyle.Critical)
+                    Exit Sub
+                End If
+                ' RPOS6.5: FileVersion up to its first "_" and "_" with the second part of
+                ' ProductVersion ("6.5 _x" and "6583.12" give "6.5_12"); RPOS7: "7.0.0.RC" and
+                ' ProductVersion; DE6: the digits of ProductVersion joined by dots.
+                setup_filename = fv.ProductVersion.Replace(" ", "")
+                If SOLBENIA_ProductName = "RPOS6.5" Then
+                    setup_filename = Split(fv.FileVersion, "_")(0).Replace(" ", "")
+                    If fv.ProductVersion.Contains(".") Then setup_filename = setup_filename & "_" & Split(fv.ProductVersion, ".")(1).Replace(" ", "")
+                    setup_file_version = setup_filename
+                ElseIf SOLBENIA_ProductName = "RPOS7" Then
+                    setup_file_version = "7.0.0.RC" & setup_filename
+                ElseIf SOLBENIA_ProductName = "DE6" Then
+                    setup_file_version = String.Join(".", setup_filename.ToCharArray())
+                End If
+                If is_ihavesetup_enabled AndAlso version <> setup_file_version Then
+                    MsgBox("There is a mismatch between the ConnectPlus version and the setup version. Please use " & version & " version to proceed with installation.")
+                    Exit Sub
+                End If
+                If description.Contains(IIf(SOLBENIA_ProductName = "RPOS6.5", "6.5", IIf(SOLBENIA_ProductName = "RPOS7", "7", SOLBENIA_ProductName))) = False Then
+                    MsgBox("Invalid setup selection. Please verify the product", MsgBoxStyle.Critical)
+                    Exit Sub
+                End If
+                If (SOLBENIA_ProductName = "RPOS7" And Val(fv.ProductVersion) < 90) Or (SOLBENIA_ProductName = "RPOS6.5" And Val(fv.ProductVersion) < 6583) Then
+                    MsgBox("This installer will not support this version of the setup. Please choose any setup with version " & SOLBENIA_ProductName & " " & IIf(SOLBENIA_ProductName = "RPOS7", "RC90", "6583") & " and above." & vbNewLine & " If you do not have, uncheck the local file option and download the same to proceed.", MsgBoxStyle.OkOnly)
+                    Exit Sub
+                End If
+                baseSetupFilePath = openFD.FileName
+                cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Selected, My.Resources.POS_Selected)
+                tt.SetToolTip(cmdSelectPOS, openFD.FileName)
+            End Using
+        Catch ex As Exception
+            WriteSetupLog("E", ex.Message, "frmSetupWizard", "cmdSelectPOS.Click", True)
+        End Try
+    End Sub
 
+    ''' <summary>
+    ''' Takes an own SQL Server setup only when its MD5 is one of the SQL setups allowed for this
+    ''' bitness.
+    ''' </summary>
     Private Sub cmdSelectSQL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSelectSQL.Click
-        Using openFD As New OpenFileDialog
-            openFD.Title = "Browse the MS SQL setup file"
-            openFD.Filter = "All Files (*.*)|*.*"
-            If openFD.ShowDialog() = DialogResult.OK Then
-                sqlsetupPath = openFD.FileName
-                If OS_bit_type = "x86" Then SQLsetuplink_X86 = openFD.FileName Else SQLsetuplink_X64 = openFD.FileName
-                cmdSelectSQL.BackgroundImage = My.Resources.SQL_Selected
-                tt.SetToolTip(cmdSelectSQL, openFD.FileName)
-            End If
-        End Using
+        Try
+            Using openFD As New OpenFileDialog
+                openFD.Title = "Browse the MS SQL setup file"
+                openFD.Filter = "All Files (*.*)|*.*"
+                If openFD.ShowDialog() = DialogResult.OK Then
+                    Dim validHashCodes() As String = {"1753DA397B4FF4185C0A2ECAA87578", "A2C6B43FA4F4D5D11A418525646463DD", "7AEAFBBA666768AFFEC051731AC7D196", "51F445948DCD901D13ED792F31919", "8163C93F7A178DB45D62D3C33B73A6D"}
+                    If OS_bit_type = "x64" Then
+                        validHashCodes = validHashCodes.Concat({"0CB44FEFAD74C122FB427DC91059", "943781C7090FCFDB0801F24963D814C"}).ToArray()
+                    Else
+                        validHashCodes = validHashCodes.Concat({"1D53A5E1971D25ECA27A72FECECBEE4", "8610717FB9778B20F23949121431C9A"}).ToArray()
+                    End If
+                    If validHashCodes.Contains(New clsHashValue().getHashValue(openFD.FileName)) = False Then
+                        MsgBox("Not a valid SQL setup file selected.", MsgBoxStyle.Information)
+                        cmdSelectSQL.BackgroundImage = My.Resources.SQL_Normal
+                        Exit Sub
+                    End If
+                    sqlsetupPath = openFD.FileName
+                    cmdSelectSQL.BackgroundImage = My.Resources.SQL_Selected
+                    tt.SetToolTip(cmdSelectSQL, openFD.FileName)
+                End If
+            End Using
+        Catch ex As Exception
+            WriteSetupLog("E", ex.Message, "frmSetupWizard", "cmdSelectSQL.Click", True)
+        End Try
     End Sub
 
     Private Sub cmbOutlet_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbOutlet.SelectedIndexChanged
-        Dim k As Integer = cmbOutlet.SelectedIndex
-        If k = -1 Then Exit Sub
-        selectedOutletId = Val(outletId(k))
-        txtOutletId.Text = outletId(k)
-        txtOutletLoc.Text = outletName(k)
-        txtOutletAddr.Text = outletAddr(k)
-        txtOutletMob.Text = outletMob(k)
-        txtOutletEmail.Text = outletEmail(k)
-        panelOutletInfo.Visible = True
+        Try
+            Dim k As Integer = cmbOutlet.SelectedIndex
+            If k = -1 Then Exit Sub
+            selectedOutletId = Val(outletId(k))
+            txtOutletId.Text = outletId(k)
+            txtOutletLoc.Text = outletName(k)
+            txtOutletAddr.Text = outletAddr(k)
+            txtOutletMob.Text = outletMob(k)
+            txtOutletEmail.Text = outletEmail(k)
+            panelOutletInfo.Visible = True
+        Catch ex As Exception
+            WriteSetupLog("E", ex.Message, "frmSetupWizard", "cmbOutlet.SelectedIndexChanged", True)
+        End Try
     End Sub
 
     ''' <summary>
