@@ -56,17 +56,9 @@ Namespace Global.LumenWorks.Framework.IO.Csv
         Public Sub New(reader As TextReader, hasHeaders As Boolean, delimiter As Char, bufferSize As Integer)
             Me.reader = reader
             Me.delimiter = delimiter
-            Dim first As List(Of String) = ReadRecord()
-            If first Is Nothing Then first = New List(Of String)
-            If hasHeaders Then
-                headers = first.ToArray()
-            Else
-                headers = Enumerable.Range(0, first.Count).Select(Function(i) "Column" & i).ToArray()
-                pending = first
-            End If
+            ' The installer's files always start with their header row (hasHeaders True).
+            headers = If(ReadRecord(), New List(Of String)).ToArray()
         End Sub
-
-        Private pending As List(Of String)
 
         ''' <summary>One record, or Nothing at the end of the text.</summary>
         Private Function ReadRecord() As List(Of String)
@@ -109,8 +101,7 @@ Namespace Global.LumenWorks.Framework.IO.Csv
 
         Public Function Read() As Boolean Implements IDataReader.Read
             Do
-                Dim record As List(Of String) = If(pending, ReadRecord())
-                pending = Nothing
+                Dim record As List(Of String) = ReadRecord()
                 If record Is Nothing Then Return False
                 recordNumber += 1
                 If record.Count = 1 AndAlso record(0) = "" AndAlso headers.Length > 1 Then Continue Do

@@ -7,13 +7,11 @@ Imports System.Net
 Namespace Global.PostToCRM
     Public Class PostIssuesToSAM
         Public Enum severity
-            Low
             medium
             High
         End Enum
 
         Public Enum priority
-            Low
             medium
             High
         End Enum

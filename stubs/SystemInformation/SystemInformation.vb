@@ -22,7 +22,6 @@ Namespace Global.SystemInformation
                 Case "RAM_GB" : Return Math.Round(New Microsoft.VisualBasic.Devices.ComputerInfo().TotalPhysicalMemory / 1024 ^ 3, 1)
                 Case "PROCESSORS" : Return Environment.ProcessorCount
                 Case "FREE_DISK_GB" : Return Math.Round(New DriveInfo(Path.GetPathRoot(Environment.SystemDirectory & Path.DirectorySeparatorChar)).AvailableFreeSpace / 1024 ^ 3, 1)
-                Case "OS_VERSION" : Return Environment.OSVersion.Version.Major + Environment.OSVersion.Version.Minor / 10
                 Case "OS_64BIT" : Return If(Environment.Is64BitOperatingSystem, 1, 0)
             End Select
             Return 0

@@ -3,7 +3,8 @@
 ' server (always refuses), the cloud backup server, the chat server and the download hosts. An
 ' HTTP server on 127.0.0.1 that the program reaches through the http_proxy setting (README.md);
 ' it answers from its data folder (customers, products, employees, backups, files), computed
-' from each request.
+' from each request, and records there the progress posts (crm.json) and fault reports
+' (issues.json) it gets; each cloud restore request keeps the steps and timestamps posted to it.
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Net
@@ -17,7 +18,9 @@ Public Class VendorServer
 
     Private ReadOnly listener As New HttpListener()
     Private ReadOnly dataFolder As String
-    Private ReadOnly restores As New Dictionary(Of Long, String)
+    Private ReadOnly dataLock As New Object
+    ''' <summary>Each cloud restore request: its customer, version, reason, and the steps and timestamps posted.</summary>
+    Private ReadOnly restores As New Dictionary(Of Long, JObject)
     Private nextRequestId As Long = 7000
 
     ''' <summary>Every request the program sent: method, host and path with query, and body.</summary>
@@ -92,28 +95,63 @@ Public Class VendorServer
         Return Text.Encoding.UTF8.GetBytes(value)
     End Function
 
+    Private Shared Function Refused() As Byte()
+        Return Utf8("<RESPONSE><ERROR_CODE>403</ERROR_CODE><ERROR_MESSAGE>The licence server refused the request.</ERROR_MESSAGE></RESPONSE>")
+    End Function
+
+    ''' <summary>Adds the entry to the list kept in the data folder under name; returns its number in the list.</summary>
+    Private Function Record(name As String, entry As JObject) As Integer
+        SyncLock dataLock
+            Dim file As String = Path.Combine(dataFolder, name)
+            Dim list As JArray = If(IO.File.Exists(file), JArray.Parse(IO.File.ReadAllText(file)), New JArray())
+            list.Add(entry)
+            IO.File.WriteAllText(file, list.ToString())
+            Return list.Count
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Records a progress post (customer, state, remarks) in crm.json. Its session is the key_id the
+    ''' program sends back once it has one, while that session is of this customer (or of none yet);
+    ''' otherwise a new installation, with the next session id.
+    ''' </summary>
+    Private Function CrmPost(q As Specialized.NameValueCollection) As Long
+        SyncLock dataLock
+            Dim file As String = Path.Combine(dataFolder, "crm.json")
+            Dim posts As List(Of JObject) = If(IO.File.Exists(file), JArray.Parse(IO.File.ReadAllText(file)).OfType(Of JObject).ToList(), New List(Of JObject))
+            Dim session As Long = CLng(Val(q("key_id")))
+            Dim owner As String = posts.Where(Function(p) CLng(p("session")) = session).Select(Function(p) CStr(p("customer"))).LastOrDefault()
+            If session = 0 OrElse owner Is Nothing OrElse (owner <> "" AndAlso q("cust_id") <> "" AndAlso owner <> q("cust_id")) Then
+                session = posts.Select(Function(p) CLng(p("session"))).DefaultIfEmpty(5000).Max() + 1
+            End If
+            Record("crm.json", New JObject(New JProperty("session", session), New JProperty("customer", q("cust_id") & ""), New JProperty("state", q("sm_state")), New JProperty("remarks", q("sm_remarks"))))
+            Return session
+        End SyncLock
+    End Function
+
     Private Function Route(request As HttpListenerRequest, body As String, ByRef status As Integer) As Byte()
         Dim q As Specialized.NameValueCollection = request.QueryString
         Dim path As String = request.Url.AbsolutePath
         Dim host As String = request.Url.Host
-        If host.Contains(".connect") Then Return Cloud(host, path, body, status)
+        If host.Contains(".connect") Then Return Cloud(host, path, body, request.Headers("api-token"), status)
         Select Case path
             Case "/license_module/license_automation.php"
                 If q("purpose") = "cust_info" Then Return Utf8(CustomerInfo(q("cust_id")))
                 ' The licence server's calls (verify_backup, inactive_last_backup): always refused.
-                Return Utf8("<RESPONSE><ERROR_CODE>403</ERROR_CODE><ERROR_MESSAGE>The licence server refused the request.</ERROR_MESSAGE></RESPONSE>")
+                Return Refused()
             Case "/license_module/get_root_order.php"
-                Return Utf8("")
+                Return Refused()
             Case "/license_module/get_latest_version_url.php"
                 Return Utf8(LatestVersion(q("customer_id"), q("product_code")).ToString())
             Case "/post_to_crm.php"
-                Return Utf8("Recorded" & vbCrLf & "Header = " & Received.Count)
+                Return Utf8("Recorded" & vbCrLf & "Header = " & CrmPost(q))
             Case "/service/process_the_request.php"
                 Dim employee As JObject = Data("employees.json").OfType(Of JObject).FirstOrDefault(Function(x) CStr(x("mobile")) = q("ph_no"))
                 If employee Is Nothing Then Return Utf8(New JObject(New JProperty("status", "failure"), New JProperty("message", "No employee or partner has the mobile number " & q("ph_no"))).ToString())
                 Return Utf8(New JObject(New JProperty("status", "success"), New JProperty("employee_name", employee("name")), New JProperty("message", "")).ToString())
             Case "/service/post_issue.php"
-                Return Utf8("Issue recorded for customer " & Web.HttpUtility.ParseQueryString(body)("cust_id"))
+                Dim issue As Specialized.NameValueCollection = Web.HttpUtility.ParseQueryString(body)
+                Return Utf8("Issue " & Record("issues.json", New JObject(issue.AllKeys.Select(Function(k) New JProperty(k, issue(k))))) & " recorded for customer " & issue("cust_id"))
             Case "/service/system_requirements.php"
                 Return Utf8(Data("requirements.json").ToString())
             Case "/chat/schedule_call.php"
@@ -210,7 +248,7 @@ Public Class VendorServer
     End Function
 
     ''' <summary>The cloud backup server: http://CUSTID.connect.../api/restore/...</summary>
-    Private Function Cloud(host As String, path As String, body As String, ByRef status As Integer) As Byte()
+    Private Function Cloud(host As String, path As String, body As String, token As String, ByRef status As Integer) As Byte()
         Dim custId As String = host.Split("."c)(0)
         Dim backupFile As String = IO.Path.Combine(dataFolder, "backups", custId, "backup.json")
         Dim segments As String() = path.Trim("/"c).Split("/"c)
@@ -218,22 +256,33 @@ Public Class VendorServer
             Return Utf8(New JObject(New JProperty("error", "No cloud backup for customer " & custId)).ToString())
         End If
         Dim backup As JObject = CType(Data(IO.Path.Combine("backups", custId, "backup.json")), JObject)
+        ' Every call but a part download carries the customer's api-token.
+        If Not path.Contains("/part/") AndAlso token <> CStr(Customer(custId)("connect_plus_token")) Then
+            status = 401
+            Return Utf8(New JObject(New JProperty("error", "The api-token is not the one of customer " & custId)).ToString())
+        End If
         Select Case If(segments.Length > 2, segments(2), "")
             Case "last_sync"
                 Return Utf8(New JObject(New JProperty("backupAvailable", True), New JProperty("lastSyncStatus", backup("lastSyncStatus")),
                     New JProperty("lastSuccessfulSyncTimestamp", backup("lastSuccessfulSyncTimestamp")), New JProperty("appVersion", backup("appVersion")),
                     New JProperty("dbVersion", backup("dbVersion")), New JProperty("sqlVersion", backup("sqlVersion"))).ToString())
             Case "init"
+                Dim request As JObject = JObject.Parse(body)
                 Dim id As Long = Interlocked.Increment(nextRequestId)
                 SyncLock restores
-                    restores(id) = custId
+                    restores(id) = New JObject(New JProperty("custId", custId), New JProperty("version", request("version")), New JProperty("reason", request("reason")),
+                                               New JProperty("steps", New JArray()), New JProperty("timestamps", New JArray()))
                 End SyncLock
                 Return Utf8(New JObject(New JProperty("requestId", id)).ToString())
             Case "databases"
                 Return Utf8(New JObject(New JProperty("databases", backup("databases"))).ToString())
         End Select
         Dim requestId As Long = CLng(Val(segments(2)))
-        If Not restores.ContainsKey(requestId) OrElse restores(requestId) <> custId Then
+        Dim restore As JObject = Nothing
+        SyncLock restores
+            restores.TryGetValue(requestId, restore)
+        End SyncLock
+        If restore Is Nothing OrElse CStr(restore("custId")) <> custId Then
             status = 404
             Return Utf8(New JObject(New JProperty("error", "Unknown restore request " & segments(2))).ToString())
         End If
@@ -248,8 +297,16 @@ Public Class VendorServer
                 Return Utf8(New JObject(New JProperty("url", "http://" & host & "/api/restore/" & requestId & "/part/" & n), New JProperty("md5", Md5Hex(parts(n - 1)))).ToString())
             Case "part"
                 Return parts(CInt(segments(4)) - 1)
-            Case "status", "timestamps"
-                Return Utf8(New JObject(New JProperty("requestId", requestId), New JProperty("recorded", True)).ToString())
+            Case "status"
+                SyncLock restores
+                    CType(restore("steps"), JArray).Add(JObject.Parse(body))
+                    Return Utf8(New JObject(New JProperty("requestId", requestId), New JProperty("code", JObject.Parse(body)("code")), New JProperty("steps", CType(restore("steps"), JArray).Count)).ToString())
+                End SyncLock
+            Case "timestamps"
+                SyncLock restores
+                    restore("timestamps") = JArray.Parse(body)
+                    Return Utf8(New JObject(New JProperty("requestId", requestId), New JProperty("timestamps", restore("timestamps"))).ToString())
+                End SyncLock
         End Select
         Return Nothing
     End Function

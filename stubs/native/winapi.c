@@ -4,19 +4,20 @@
  * Setup.exe, where Mono looks for them (see README.md).
  *
  * It does the real INI work that every job rests on: GetPrivateProfileString and
- * WritePrivateProfileString, in the UTF-8 ("Declare Auto") and UTF-16 (the ...W aliases) forms,
- * with sections and keys matched without regard to case, Windows paths with backslashes, and
- * writes that create the file, section and key. The rest give plain answers: the locale calls
- * succeed with US English, the machine counts as connected, and posted messages are accepted.
+ * WritePrivateProfileString (the "Declare Auto" forms, UTF-8 here), with sections and keys
+ * matched without regard to case, Windows paths with backslashes, and writes that create the
+ * file, section and key. The other calls answer from this machine: the locale calls from its LANG
+ * (as WindowsHost seeds the system language), the connection state from its network interfaces;
+ * posted messages are accepted.
  */
 #include <ctype.h>
+#include <ifaddrs.h>
+#include <net/if.h>
 #include <stdint.h>
 #include <stdio.h>
 #include <stdlib.h>
 #include <string.h>
 #include <strings.h>
-
-typedef uint16_t wchar16;
 
 /* The path as this system writes it: backslashes become slashes. */
 static char *unix_path(const char *path) {
@@ -51,12 +52,10 @@ static void trimmed(const char *start, const char *end, char *out, size_t size) 
     out[n] = 0;
 }
 
-/* Finds the value of key in section; returns 1 and fills value when found. When key is NULL,
- * value gets the section's keys, each ended by a NUL. */
+/* Finds the value of key in section; returns 1 and fills value when found. */
 static int ini_lookup(const char *text, const char *section, const char *key, char *value, size_t size) {
     char line[4096], name[4096];
-    int in_section = 0, found = 0;
-    size_t used = 0;
+    int in_section = 0;
     const char *p = text;
     while (p && *p) {
         const char *eol = strchr(p, '\n');
@@ -73,11 +72,7 @@ static int ini_lookup(const char *text, const char *section, const char *key, ch
         char *eq = strchr(line, '=');
         if (!in_section || !eq || line[0] == ';') continue;
         trimmed(line, eq, name, sizeof name);
-        if (!key) {
-            size_t n = strlen(name) + 1;
-            if (used + n < size) { memcpy(value + used, name, n); used += n; }
-            found = 1;
-        } else if (strcasecmp(name, key) == 0) {
+        if (strcasecmp(name, key) == 0) {
             trimmed(eq + 1, eq + 1 + strlen(eq + 1), value, size);
             size_t n = strlen(value);
             if (n >= 2 && value[0] == '"' && value[n - 1] == '"') {
@@ -87,31 +82,19 @@ static int ini_lookup(const char *text, const char *section, const char *key, ch
             return 1;
         }
     }
-    if (!key && size) value[used < size ? used : size - 1] = 0;
-    return found;
+    return 0;
 }
 
-static int get_profile(const char *section, const char *key, const char *def, char *out, int size, const char *path) {
+int GetPrivateProfileString(const char *section, const char *key, const char *def, char *out, int size, const char *path) {
     if (size <= 0) return 0;
     char *text = read_file(path);
     char *value = calloc(65536, 1);
-    if (!text || !section || !ini_lookup(text, section, key, value, 65536))
+    if (!text || !section || !key || !ini_lookup(text, section, key, value, 65536))
         snprintf(value, 65536, "%s", def ? def : "");
-    int n;
-    if (!key && section && text) {
-        n = 0;
-        while (value[n] || value[n + 1]) n++;
-        if (value[0]) n++;
-        if (n > size - 2) n = size - 2;
-        memcpy(out, value, n);
-        out[n] = 0;
-        out[n + 1] = 0;
-    } else {
-        n = (int)strlen(value);
-        if (n > size - 1) n = size - 1;
-        memcpy(out, value, n);
-        out[n] = 0;
-    }
+    int n = (int)strlen(value);
+    if (n > size - 1) n = size - 1;
+    memcpy(out, value, n);
+    out[n] = 0;
     free(value);
     free(text);
     return n;
@@ -153,23 +136,23 @@ static int is_key(const char *line, const char *key) {
     return strcasecmp(name, key) == 0;
 }
 
-/* Sets key in section (value NULL removes the key, key NULL removes the section), creating the
- * file, the section and the key as needed. */
-static int write_profile(const char *section, const char *key, const char *value, const char *path) {
-    if (!section || !path) return 0;
+/* Sets key in section, creating the file, the section and the key as needed. */
+int64_t WritePrivateProfileString(const char *section, const char *key, const char *value, const char *path) {
+    if (!section || !key || !path) return 0;
+    if (!value) value = "";
     char *text = read_file(path);
     if (!text) text = strdup("");
     char **lines, name[4096];
-    int n = split_lines(text, &lines), start = -1, stop = n, keyline = -1, last = -1;
+    int n = split_lines(text, &lines), start = -1, keyline = -1, last = -1;
     for (int i = 0; i < n; i++) {
         if (section_of(lines[i], name, sizeof name)) {
-            if (start >= 0) { stop = i; break; }
+            if (start >= 0) break;
             if (strcasecmp(name, section) == 0) { start = i; last = i; }
         } else if (start >= 0) {
             char t[4096];
             trimmed(lines[i], lines[i] + strlen(lines[i]), t, sizeof t);
             if (t[0]) last = i;
-            if (key && keyline < 0 && is_key(lines[i], key)) keyline = i;
+            if (keyline < 0 && is_key(lines[i], key)) keyline = i;
         }
     }
     char *file = unix_path(path);
@@ -177,90 +160,56 @@ static int write_profile(const char *section, const char *key, const char *value
     free(file);
     if (!f) { free(lines); free(text); return 0; }
     for (int i = 0; i < n; i++) {
-        if (start >= 0 && !key && i >= start && i < stop) continue;
         if (i == keyline) {
-            if (value) fprintf(f, "%s=%s\r\n", key, value);
+            fprintf(f, "%s=%s\r\n", key, value);
             continue;
         }
         fprintf(f, "%s\r\n", lines[i]);
-        if (i == last && keyline < 0 && key && value) fprintf(f, "%s=%s\r\n", key, value);
+        if (i == last && keyline < 0) fprintf(f, "%s=%s\r\n", key, value);
     }
-    if (start < 0 && key && value) fprintf(f, "[%s]\r\n%s=%s\r\n", section, key, value);
+    if (start < 0) fprintf(f, "[%s]\r\n%s=%s\r\n", section, key, value);
     fclose(f);
     free(lines);
     free(text);
     return 1;
 }
 
-/* UTF-16 to a new UTF-8 string (NULL stays NULL). */
-static char *to_utf8(const wchar16 *w) {
-    if (!w) return NULL;
-    size_t n = 0;
-    while (w[n]) n++;
-    char *s = malloc(n * 3 + 1), *o = s;
-    for (size_t i = 0; i < n; i++) {
-        uint32_t c = w[i];
-        if (c >= 0xD800 && c < 0xDC00 && i + 1 < n) c = 0x10000 + ((c - 0xD800) << 10) + (w[++i] - 0xDC00);
-        if (c < 0x80) *o++ = (char)c;
-        else if (c < 0x800) { *o++ = 0xC0 | (c >> 6); *o++ = 0x80 | (c & 0x3F); }
-        else if (c < 0x10000) { *o++ = 0xE0 | (c >> 12); *o++ = 0x80 | ((c >> 6) & 0x3F); *o++ = 0x80 | (c & 0x3F); }
-        else { *o++ = 0xF0 | (c >> 18); *o++ = 0x80 | ((c >> 12) & 0x3F); *o++ = 0x80 | ((c >> 6) & 0x3F); *o++ = 0x80 | (c & 0x3F); }
-    }
-    *o = 0;
-    return s;
+/* The Windows locale id of this machine's LANG ("en_US.UTF-8" gives 0x0409); 0x1000, the id of a
+ * locale Windows doesn't name, for any other. */
+int GetSystemDefaultLCID(void) {
+    static const struct { const char *name; int lcid; } locales[] = {
+        {"en_US", 0x0409}, {"en_GB", 0x0809}, {"en_AU", 0x0C09}, {"en_CA", 0x1009}, {"en_NZ", 0x1409},
+        {"en_IE", 0x1809}, {"en_ZA", 0x1C09}, {"en_JM", 0x2009}, {"en_BZ", 0x2809}, {"en_TT", 0x2C09},
+        {"en_ZW", 0x3009}, {"en_PH", 0x3409}, {"en_IN", 0x4009}, {"en_MY", 0x4409}, {"en_SG", 0x4809},
+        {"fr_FR", 0x040C}, {"de_DE", 0x0407}, {"es_ES", 0x0C0A}, {"it_IT", 0x0410}, {"pt_BR", 0x0416},
+        {"nl_NL", 0x0413}, {"ru_RU", 0x0419}, {"ja_JP", 0x0411}, {"zh_CN", 0x0804}, {"ar_SA", 0x0401},
+        {"hi_IN", 0x0439}, {"ta_IN", 0x0449}, {"ms_MY", 0x043E},
+    };
+    const char *lang = getenv("LC_ALL");
+    if (!lang || !*lang) lang = getenv("LANG");
+    if (!lang) return 0x1000;
+    for (size_t i = 0; i < sizeof locales / sizeof locales[0]; i++)
+        if (strncmp(lang, locales[i].name, 5) == 0) return locales[i].lcid;
+    return 0x1000;
 }
 
-/* UTF-8 (len bytes, NULs kept) to UTF-16 in out (size units); returns the units written. */
-static int to_utf16(const char *s, int len, wchar16 *out, int size) {
-    int o = 0;
-    for (int i = 0; i < len && o < size; ) {
-        unsigned char c = (unsigned char)s[i];
-        uint32_t u;
-        int k = c < 0x80 ? 1 : c < 0xE0 ? 2 : c < 0xF0 ? 3 : 4;
-        u = k == 1 ? c : k == 2 ? c & 0x1F : k == 3 ? c & 0x0F : c & 0x07;
-        for (int j = 1; j < k && i + j < len; j++) u = (u << 6) | (s[i + j] & 0x3F);
-        i += k;
-        if (u >= 0x10000 && o + 1 < size) { u -= 0x10000; out[o++] = 0xD800 + (u >> 10); out[o++] = 0xDC00 + (u & 0x3FF); }
-        else out[o++] = (wchar16)u;
-    }
-    return o;
+/* Succeeds for this machine's locale only, as Windows changes only the user's own locale. */
+int SetLocaleInfoA(int locale, int type, const char *data) {
+    return locale == GetSystemDefaultLCID() && data && *data;
 }
 
-int GetPrivateProfileString(const char *section, const char *key, const char *def, char *out, int size, const char *path) {
-    return get_profile(section, key, def, out, size, path);
-}
-
-int64_t WritePrivateProfileString(const char *section, const char *key, const char *value, const char *path) {
-    return write_profile(section, key, value, path);
-}
-
-int GetPrivateProfileStringW(const wchar16 *section, const wchar16 *key, const wchar16 *def, wchar16 *out, int size, const wchar16 *path) {
-    if (size <= 0) return 0;
-    char *s = to_utf8(section), *k = to_utf8(key), *d = to_utf8(def), *p = to_utf8(path);
-    char *buf = calloc((size_t)size * 4 + 2, 1);
-    int n = get_profile(s, k, d, buf, size * 4, p);
-    int units = to_utf16(buf, n, out, size - 1);
-    out[units] = 0;
-    free(s); free(k); free(d); free(p); free(buf);
-    return units;
-}
-
-int WritePrivateProfileStringW(const wchar16 *section, const wchar16 *key, const wchar16 *value, const wchar16 *path) {
-    char *s = to_utf8(section), *k = to_utf8(key), *v = to_utf8(value), *p = to_utf8(path);
-    int r = write_profile(s, k, v, p);
-    free(s); free(k); free(v); free(p);
-    return r;
-}
-
-int SetLocaleInfoA(int locale, int type, const char *data) { return 1; }
-
-int GetSystemDefaultLCID(void) { return 0x0409; }
-
-int64_t GetExitCodeProcess(int64_t process, int64_t exitCode) { return 1; }
-
+/* Connected (INTERNET_CONNECTION_LAN) when an interface other than loopback is up and running
+ * with an address; else offline. */
 int InternetGetConnectedState(int *flags, int reserved) {
-    if (flags) *flags = 0x02; /* INTERNET_CONNECTION_LAN */
-    return 1;
+    struct ifaddrs *list, *a;
+    int up = 0;
+    if (getifaddrs(&list) == 0) {
+        for (a = list; a; a = a->ifa_next)
+            if (a->ifa_addr && (a->ifa_flags & IFF_UP) && (a->ifa_flags & IFF_RUNNING) && !(a->ifa_flags & IFF_LOOPBACK)) up = 1;
+        freeifaddrs(list);
+    }
+    if (flags) *flags = up ? 0x02 : 0x20;
+    return up;
 }
 
 int PostMessageA(int hwnd, int msg, int wparam, int lparam) { return 1; }
