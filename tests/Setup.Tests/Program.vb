@@ -10,14 +10,53 @@ Public Module Program
     Private globals As Dictionary(Of FieldInfo, Object)
     Public Messages As New List(Of String)
 
+    Private port As Integer
+
+    ''' <summary>The vendor server; in a scenario's process (RunEnding) that of the test that started it.</summary>
     Public Function Vendor() As Global.VendorServer.VendorServer
-        If server Is Nothing Then
-            Dim port As Integer = New Random().Next(40000, 50000)
-            server = New Global.VendorServer.VendorServer(port, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "vendor-data"))
+        If port = 0 Then
+            port = CInt(Val(Environment.GetEnvironmentVariable("SETUP_TESTS_VENDOR")))
+            If port = 0 Then
+                port = New Random().Next(40000, 50000)
+                server = New Global.VendorServer.VendorServer(port, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "vendor-data"))
+            End If
             WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & port & "/")
             Global.WindowsHost.WindowsHost.Seed()
         End If
         Return server
+    End Function
+
+    ''' <summary>
+    ''' For a path that the program ends (End): runs the scenario, a Public Shared Sub named
+    ''' "Class.Method" of this assembly, in a new process of this test host started as the program
+    ''' is (with these arguments, or the six it was given), in the folder as its current directory.
+    ''' Returns what that process printed: the dialogs it answered, and "[END ]" if the program
+    ''' ended it.
+    ''' </summary>
+    Public Function RunEnding(scenario As String, folder As String, Optional args As String = Nothing, Optional hostReached As String = Nothing) As String
+        Vendor()
+        Dim info As New ProcessStartInfo(Process.GetCurrentProcess().MainModule.FileName,
+                                         """" & GetType(Program).Assembly.Location & """ " & If(args, String.Join(" ", Environment.GetCommandLineArgs().Skip(1)))) With {
+                                         .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = folder}
+        info.EnvironmentVariables("SETUP_TESTS_SCENARIO") = scenario
+        info.EnvironmentVariables("SETUP_TESTS_VENDOR") = port.ToString()
+        Dim output As New Text.StringBuilder()
+        Using child As Process = Process.Start(info)
+            ' The program's log goes to that process's output; where it logs hostReached, the program
+            ' goes on to a host these machines lack (SQL Server waits minutes to time out): stopped there.
+            Dim line As String = child.StandardOutput.ReadLine()
+            While line IsNot Nothing
+                output.AppendLine(line)
+                If line.Contains("dialog:") OrElse line.StartsWith("[") Then Console.WriteLine(line)
+                If hostReached IsNot Nothing AndAlso line.Contains(hostReached) Then
+                    Console.WriteLine("           stopped at the host: " & hostReached)
+                    child.Kill()
+                End If
+                line = child.StandardOutput.ReadLine()
+            End While
+            child.WaitForExit()
+        End Using
+        Return output.ToString()
     End Function
 
     Private ReadOnly handled As New HashSet(Of Form)
@@ -90,6 +129,28 @@ Public Module Program
         form.Show()
         Application.DoEvents()
         Return form
+    End Function
+
+    ''' <summary>A responder for Answering that types the file's name in the program's file dialog and opens it.</summary>
+    Public Function ChoosingFile(fileName As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   Dim controls As List(Of Control) = Descendants(f)
+                   Dim open As Button = controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open")
+                   Dim name As ComboBox = controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                   If open Is Nothing OrElse name Is Nothing Then Return False
+                   name.Text = fileName
+                   open.PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    Private Function Descendants(parent As Control) As List(Of Control)
+        Dim all As New List(Of Control)
+        For Each child As Control In parent.Controls
+            all.Add(child)
+            all.AddRange(Descendants(child))
+        Next
+        Return all
     End Function
 
     ''' <summary>Calls one of the form's own members that is not public.</summary>

@@ -16,6 +16,8 @@ Public Module TestHost
     End Sub
 
     Public Function Main(args As String()) As Integer
+        Dim scenario As String = Environment.GetEnvironmentVariable("SETUP_TESTS_SCENARIO")
+        If scenario <> "" Then Return RunScenario(scenario)
         Dim done As New ManualResetEvent(False)
         ' The program ends the process (End) on its error paths: that is reported as an error.
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
@@ -57,5 +59,17 @@ Public Module TestHost
         ' Exit at once: Mono aborts when it shuts down threads that the program's forms left behind.
         Environment.Exit(If(failed = 0 And total > 0, 0, 1))
         Return 1
+    End Function
+
+    ''' <summary>One scenario of Program.RunEnding, in this process: "[END ]" when the program ends it.</summary>
+    Private Function RunScenario(scenario As String) As Integer
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not finished Then Console.WriteLine("[END ] the program ended the process")
+        log4net.Config.BasicConfigurator.Configure(log4net.LogManager.GetRepository(GetType(frmInstaller).Assembly))
+        Dim names As String() = scenario.Split("."c)
+        GetType(TestHost).Assembly.GetType("Setup.Tests." & names(0)).GetMethod(names(1)).Invoke(Nothing, Nothing)
+        finished = True
+        Console.WriteLine("[DONE] the scenario returned")
+        Environment.Exit(0)
+        Return 0
     End Function
 End Module

@@ -1,3 +1,6 @@
+Imports System.Reflection
+Imports System.Reflection.Emit
+
 ''' <summary>frmInstaller's own handlers and members on the welcome and download pages.</summary>
 Public Class WizardTests
     <Fact>
@@ -27,25 +30,54 @@ Public Class WizardTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub AnOwnSetupIsTakenOnlyWhenItIsASetupProgram()
-        Using form As frmInstaller = StartInstaller()
-            Dim notASetup As String = Path.Combine(TestFolder.Create(), "notes.exe")
-            File.WriteAllText(notASetup, "plain text")
-            Dim baseSetup = GetType(frmInstaller).GetField("baseSetupFilePath", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            form.chkDownload.Checked = True
-            Dim accepted, refused As Boolean
-            Answering(Sub()
-                          accepted = CBool(CallPrivate(form, "SelectOwnSetup", GetType(WizardTests).Assembly.Location))
-                          Assert.Equal(GetType(WizardTests).Assembly.Location, baseSetup.GetValue(form))
-                          refused = Not CBool(CallPrivate(form, "SelectOwnSetup", notASetup))
-                      End Sub)
+    ''' <summary>A program file whose version information is that of a product setup.</summary>
+    Private Shared Function SetupFile(description As String, productVersion As String) As String
+        Dim folder As String = TestFolder.Create()
+        Dim builder As AssemblyBuilder = AppDomain.CurrentDomain.DefineDynamicAssembly(New AssemblyName("setup"), AssemblyBuilderAccess.Save, folder)
+        builder.SetCustomAttribute(New CustomAttributeBuilder(GetType(AssemblyTitleAttribute).GetConstructor({GetType(String)}), {description}))
+        builder.SetCustomAttribute(New CustomAttributeBuilder(GetType(AssemblyInformationalVersionAttribute).GetConstructor({GetType(String)}), {productVersion}))
+        builder.DefineVersionInfoResource()
+        builder.DefineDynamicModule("setup", "setup.exe")
+        builder.Save("setup.exe")
+        Return Path.Combine(folder, "setup.exe")
+    End Function
 
-            Assert.True(accepted)
-            Assert.True(refused)
+    <Fact>
+    Public Sub AnOwnSetupIsTakenOnlyWhenItIsThisProductsSetupOfTheServersVersionFromRC90()
+        Using form As frmInstaller = StartInstaller()
+            SOLBENIA_ProductName = "RPOS7"
+            version = "7.0.0.RC95"
+            form.chkDownload.Checked = True
+            Dim baseSetup As FieldInfo = GetType(frmInstaller).GetField("baseSetupFilePath", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Dim choose = Function(file As String) As String
+                             Messages.Clear()
+                             Answering(Sub() CallPrivate(form, "cmdSelectPOS_Click", form.cmdSelectPOS, EventArgs.Empty), respond:=ChoosingFile(file))
+                             ' Messages(0) is the file dialog itself.
+                             Return If(Messages.Count = 1, CStr(baseSetup.GetValue(form)), Messages.Last())
+                         End Function
+
+            Dim setup As String = SetupFile("EvveVo RPOS7 Setup", "95")
+            Assert.Equal(setup, choose(setup))
+            Assert.Equal("7.0.0.RC95", form.setup_file_version)
+
+            Assert.StartsWith("This is not a valid setup file.", choose(SetupFile("EvveVo RPOS7", "95")))
+            Assert.StartsWith("There is a mismatch between the ConnectPlus version and the setup version. Please use 7.0.0.RC95", choose(SetupFile("EvveVo RPOS7 Setup", "94")))
+            Assert.Equal("Invalid setup selection. Please verify the product", choose(SetupFile("EvveVo DE Setup", "95")))
+            version = "7.0.0.RC85"
+            Assert.StartsWith("This installer will not support this version of the setup. Please choose any setup with version RPOS7 RC90 and above.", choose(SetupFile("EvveVo RPOS7 Setup", "85")))
             Assert.Equal("", baseSetup.GetValue(form))
-            Assert.Single(Messages, Function(m) m.StartsWith("This is not a valid setup file."))
-            Assert.True(form.is_ihavesetup_enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnOwnSqlSetupIsRefusedUnlessItIsOneOfTheAllowedSetups()
+        Using form As frmInstaller = StartInstaller()
+            Dim notSql As String = Path.Combine(TestFolder.Create(), "SQLEXPR_x64_ENU.exe")
+            File.WriteAllText(notSql, "not the SQL Server setup")
+            Answering(Sub() CallPrivate(form, "cmdSelectSQL_Click", form.cmdSelectSQL, EventArgs.Empty), respond:=ChoosingFile(notSql))
+
+            Assert.Equal("Not a valid SQL setup file selected.", Messages.Last())
+            Assert.Null(GetType(frmInstaller).GetField("sqlsetupPath", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form))
         End Using
     End Sub
 
@@ -73,32 +105,104 @@ Public Class WizardTests
             SetupName = "RPOS7SETUP.exe"
             SqLLocalDB_Link_X64 = "http://download.microsoft.com/download/x64/SqlLocalDB.MSI"
             SqLnativeCliLink_X64 = "http://download.microsoft.com/download/x64/sqlncli.msi"
-            print_link = "http://download.vendor.example/files/Easy_print.exe"
             web_ReporterLink = "http://download.vendor.example/files/no_such_web_reporter.exe"
 
             Answering(Sub() form.downloadProduct())
 
-            Assert.Equal({"Easy_print.exe", "RPOS7SETUP.exe", "SqlLocalDB.msi", "sqlncli.msi", "web_reporter.exe"},
-                         CType(GetType(frmInstaller).GetProperty("downloader", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form), FileDownloader).Files.Select(Function(f) f.Destination).OrderBy(Function(f) f))
+            Assert.Equal({"RPOS7SETUP.exe", "SqlLocalDB.msi", "sqlncli.msi", "web_reporter.exe"},
+                         CType(GetType(frmInstaller).GetProperty("downloader", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(form), FileDownloader).Files.Select(Function(f) f.Destination).OrderBy(Function(f) f))
             Assert.True(File.Exists(Path.Combine(folder, "RPOS7SETUP.exe")))
             Assert.True(File.Exists(Path.Combine(folder, "SqlLocalDB.msi")))
+            ' Installation is not run: it would start msiexec, which isn't on these machines.
             Assert.Equal({"Due to some internet connectivity issues could not download all the required components. Please try again after resolving the issue"}, Messages)
         End Using
     End Sub
 
+    ''' <summary>An executable that records its name and arguments in ran.txt of its folder.</summary>
+    Public Shared Function Recorder(folder As String, name As String) As String
+        Dim file As String = Path.Combine(folder, name)
+        IO.File.WriteAllText(file, "#!/bin/sh" & vbLf & "echo ""$(basename ""$0"") $*"" >> """ & Path.Combine(folder, "ran.txt") & """" & vbLf)
+        Process.Start("chmod", "+x """ & file & """").WaitForExit()
+        Return file
+    End Function
+
     <Fact>
-    Public Sub InstallationLetsTheWizardGoOnToTheBusinessDetails()
+    Public Sub ADemoInstallsLocalDbAndItsClientThenTheProductOnceEveryFileIsDownloaded()
+        Dim path As String = Environment.GetEnvironmentVariable("PATH")
         Using form As frmInstaller = StartInstaller()
+            Dim tools As String = TestFolder.Create()
+            Recorder(tools, "msiexec")
+            Environment.SetEnvironmentVariable("PATH", tools & ":" & path)
+            Dim folder As String = TestFolder.Create()
+            form.txtbrowse.Text = folder
+            InstallationPath = IO.Path.Combine(folder, "EvveVoRPOS7")
             EvaluationMode = "demo"
             InstallType = "NEW"
-            GetType(frmInstaller).GetField("insState", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(form, "download")
+            OS_bit_type = "x64"
+            SqLLocalDB_Link_X64 = "http://download.microsoft.com/download/x64/SqlLocalDB.MSI"
+            SqLnativeCliLink_X64 = "http://download.microsoft.com/download/x64/sqlncli.msi"
+            form.chkDownload.Checked = True
+            GetType(frmInstaller).GetField("baseSetupFilePath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, Recorder(tools, "RPOS7SETUP.exe"))
+            GetType(frmInstaller).GetField("insState", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, "download")
             form.chkLicense.Checked = True
 
-            form.Installation()
-            Assert.True(form.cmdNext.Visible And form.cmdNext.Enabled)
-            form.cmdNext.PerformClick()
+            Answering(Sub() form.downloadProduct())
 
+            Assert.StartsWith("Downloaded ", form.lblTotalProgressDetails.Text)
+            Assert.Equal({"msiexec /i " & folder & "\SqlLocalDB.msi /qn IACCEPTSQLLOCALDBLICENSETERMS=YES IACCEPTSQLNCLILICENSETERMS=YES",
+                          "msiexec /i " & folder & "\sqlncli.msi /qn IACCEPTSQLLOCALDBLICENSETERMS=YES IACCEPTSQLNCLILICENSETERMS=YES",
+                          "RPOS7SETUP.exe /VERYSILENT /NORESTART /DIR=" & InstallationPath & " /INSTALL=AUTO"},
+                         File.ReadAllLines(IO.Path.Combine(tools, "ran.txt")))
+            Assert.True(form.cmdNext.Visible And form.cmdNext.Enabled)
+            Assert.Equal("", form.lblSts.Text)
+            form.cmdNext.PerformClick()
             Assert.True(form.FramStoredtls.Visible)
         End Using
+        Environment.SetEnvironmentVariable("PATH", path)
+    End Sub
+
+    ''' <summary>Scenario: a live installation whose SQL Server setup is in the folder.</summary>
+    Public Shared Sub InstallSqlServer()
+        Dim form As frmInstaller = StartInstaller()
+        EvaluationMode = "live"
+        InstallType = "NEW"
+        GetType(frmInstaller).GetField("sqlsetupPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, Recorder(Environment.CurrentDirectory, "SqlSetup.exe"))
+        Answering(Sub() form.Installation())
+    End Sub
+
+    <Fact>
+    Public Sub ALiveInstallationInstallsSqlServerWithTheProductsCollationThenReachesTheSqlService()
+        Dim folder As String = TestFolder.Create()
+
+        Dim output As String = RunEnding("WizardTests.InstallSqlServer", folder)
+
+        Dim sqlSetup As String = File.ReadAllLines(Path.Combine(folder, "ran.txt")).Single()
+        Assert.StartsWith("SqlSetup.exe /QS /IACCEPTSQLSERVERLICENSETERMS /ACTION=Install ", sqlSetup)
+        Assert.Contains(" /INSTANCENAME=SOLBENIA ", sqlSetup)
+        Assert.Contains(" /SQLCOLLATION=SQL_Latin1_General_CP1_CI_AS ", sqlSetup)
+        Assert.Contains(" /SECURITYMODE=SQL ", sqlSetup)
+        ' Then sc.exe, a Windows program, configures the SQL Server service: the host ends it here.
+        Assert.Contains("[END ]", output)
+    End Sub
+
+    ''' <summary>Scenario: Start Installation's download when the server gives no setup link.</summary>
+    Public Shared Sub DownloadWithoutSetupLink()
+        Dim form As frmInstaller = StartInstaller()
+        form.txtbrowse.Text = Environment.CurrentDirectory
+        EvaluationMode = "live"
+        version = "7.0.0.RC95"
+        SetupLink = ""
+        Answering(Sub() form.downloadProduct())
+    End Sub
+
+    <Fact>
+    Public Sub WithoutASetupLinkTheDownloadEndsWithTheServerVersionMessage()
+        Dim folder As String = TestFolder.Create()
+
+        Dim output As String = RunEnding("WizardTests.DownloadWithoutSetupLink", folder)
+
+        Assert.Contains("dialog: The server version 7.0.0.RC95 is not available for download right now. If you have the setup in local machine, kindly browse and proceed the same.", output)
+        Assert.Contains("[END ]", output)
+        Assert.Empty(Directory.GetFiles(folder, "*.exe"))
     End Sub
 End Class
