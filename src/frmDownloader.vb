@@ -33,6 +33,7 @@ Public Class frmDownloader
 
     End Sub
     Private Sub frmDownloader_load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        Directory.CreateDirectory(downpath)
         With downloader
             .Files.Clear()
             .LocalDirectory = downpath
