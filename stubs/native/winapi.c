@@ -85,7 +85,7 @@ static int ini_lookup(const char *text, const char *section, const char *key, ch
     return 0;
 }
 
-int GetPrivateProfileString(const char *section, const char *key, const char *def, char *out, int size, const char *path) {
+static int get_profile(const char *section, const char *key, const char *def, char *out, int size, const char *path) {
     if (size <= 0) return 0;
     char *text = read_file(path);
     char *value = calloc(65536, 1);
@@ -137,7 +137,7 @@ static int is_key(const char *line, const char *key) {
 }
 
 /* Sets key in section, creating the file, the section and the key as needed. */
-int64_t WritePrivateProfileString(const char *section, const char *key, const char *value, const char *path) {
+static int64_t write_profile(const char *section, const char *key, const char *value, const char *path) {
     if (!section || !key || !path) return 0;
     if (!value) value = "";
     char *text = read_file(path);
@@ -172,6 +172,26 @@ int64_t WritePrivateProfileString(const char *section, const char *key, const ch
     free(lines);
     free(text);
     return 1;
+}
+
+/* Mono copies a Declare's String arguments back after the call (VB's copy-in/copy-out), reading
+ * as many UTF-8 bytes as the string has characters, which cuts a non-ASCII character short and
+ * throws. Once used, the bytes of non-ASCII characters are made '?', so that any cut is valid. */
+static void used(char *s) {
+    for (; s && *s; s++)
+        if ((unsigned char)*s >= 0x80) *s = '?';
+}
+
+int GetPrivateProfileString(char *section, char *key, char *def, char *out, int size, char *path) {
+    int n = get_profile(section, key, def, out, size, path);
+    used(section); used(key); used(def); used(path);
+    return n;
+}
+
+int64_t WritePrivateProfileString(char *section, char *key, char *value, char *path) {
+    int64_t written = write_profile(section, key, value, path);
+    used(section); used(key); used(value); used(path);
+    return written;
 }
 
 /* The Windows locale id of this machine's LANG ("en_US.UTF-8" gives 0x0409); 0x1000, the id of a
