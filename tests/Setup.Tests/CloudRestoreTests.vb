@@ -46,7 +46,10 @@ Public Class CloudRestoreTests
         Try
             Return RunEnding("CloudRestoreTests.ResumeTheRestore", folder, "SQL=1 CUSTID=1002 BIT=x64 MODE=NEW ORDERNO=0 SQL_VER=2010", "Proceeding to Delete before Import...")
         Finally
-            Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).DeleteValue("RPOS7PATH")
+            Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\EvveVo", True)
+                key.DeleteValue("RPOS7PATH")
+                key.Flush()
+            End Using
         End Try
     End Function
 
