@@ -46,7 +46,8 @@ Partial Public Class frmInstaller
     End Sub
 
     ''' <summary>
-    ''' Runs a setup program and waits for it; a non-zero exit code ends the installer.
+    ''' Runs a setup program and waits for it; a non-zero exit code is reported and ends the
+    ''' installer.
     ''' </summary>
     Private Sub RunSetupAndWait(ByVal fileName As String, ByVal arguments As String)
         WriteSetupLog("I", "Running " & fileName & " " & arguments, "frmSetupWizard", "Installation", True)
@@ -54,10 +55,7 @@ Partial Public Class frmInstaller
         While proc.HasExited = False
             Application.DoEvents()
         End While
-        If proc.ExitCode <> 0 Then
-            WriteSetupLog("I", fileName & " ended with exit code " & proc.ExitCode, "frmSetupWizard", "Installation", True)
-            End
-        End If
+        If proc.ExitCode <> 0 Then WriteSetupLog("E", fileName & " ended with exit code " & proc.ExitCode, "frmSetupWizard", "Installation", True)
     End Sub
 
     ''' <summary>

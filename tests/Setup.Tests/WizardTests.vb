@@ -185,6 +185,26 @@ Public Class WizardTests
         Assert.Contains("[END ]", output)
     End Sub
 
+    ''' <summary>Scenario: a demo installation whose product setup fails with exit code 3.</summary>
+    Public Shared Sub InstallAFailingSetup()
+        Dim form As frmInstaller = StartInstaller()
+        EvaluationMode = "demo"
+        Dim setup As String = Recorder(Environment.CurrentDirectory, "RPOS7SETUP.exe")
+        File.AppendAllText(setup, "exit 3" & vbLf)
+        GetType(frmInstaller).GetField("baseSetupFilePath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(form, setup)
+        Answering(Sub() form.Installation())
+    End Sub
+
+    <Fact>
+    Public Sub AProductSetupThatFailsIsReportedAndEndsTheInstallation()
+        Dim folder As String = TestFolder.Create()
+
+        Dim output As String = RunEnding("WizardTests.InstallAFailingSetup", folder)
+
+        Assert.Contains("dialog: " & Path.Combine(folder, "RPOS7SETUP.exe") & " ended with exit code 3", output)
+        Assert.Contains("[END ]", output)
+    End Sub
+
     ''' <summary>Scenario: Start Installation's download when the server gives no setup link.</summary>
     Public Shared Sub DownloadWithoutSetupLink()
         Dim form As frmInstaller = StartInstaller()
