@@ -166,7 +166,7 @@ Public Class RestoreDb
                         End If
                         If dbName <> "" Then
                             Dim product As String = findProduct(dbName)
-                            SOLBENIA_ProductName = product
+                            If product <> "" Then SOLBENIA_ProductName = product
                             ' Only the main databases (RPOS7, MEDISHOPDB, RAYMEDI in any case) go
                             ' on to the install check and temporary restore. Other recognised
                             ' backups in the folder are only identified here.
@@ -451,10 +451,11 @@ Public Class RestoreDb
                             Catch ex As Exception
                             End Try
                             WriteSetupLog("I", "Restoring database " + dbName, "frmRestoreDb", "", True)
-                            ' Files are placed under InstallationPath\database and named after
-                            ' their logical names. REPLACE overwrites an existing database of the
-                            ' same name.
-                            bkupsetpath = "RESTORE DATABASE " & dbNameIdent & " FROM DISK='" & Replace(file1.FullName, "'", "''") & "' WITH MOVE '" & Replace(backupdbInfo.Rows(0).Item("LogicalName").ToString, "'", "''") & "' TO '" & Replace(InstallationPath, "'", "''") & "\database\" & Replace(backupdbInfo.Rows(0).Item("LogicalName").ToString, "'", "''") & ".mdf'," & "Move '" & Replace(backupdbInfo.Rows(1).Item("LogicalName").ToString, "'", "''") & "' TO '" & Replace(InstallationPath, "'", "''") & "\database\" & Replace(backupdbInfo.Rows(1).Item("LogicalName").ToString, "'", "''") & ".ldf', replace"
+                            ' Files are placed under InstallationPath\database, or under
+                            ' InstallationPath\db for DE6, and named after their logical names.
+                            ' REPLACE overwrites an existing database of the same name.
+                            Dim dataFolder As String = If(SOLBENIA_ProductName <> "DE6", "\database\", "\db\")
+                            bkupsetpath = "RESTORE DATABASE " & dbNameIdent & " FROM DISK='" & Replace(file1.FullName, "'", "''") & "' WITH MOVE '" & Replace(backupdbInfo.Rows(0).Item("LogicalName").ToString, "'", "''") & "' TO '" & Replace(InstallationPath, "'", "''") & dataFolder & Replace(backupdbInfo.Rows(0).Item("LogicalName").ToString, "'", "''") & ".mdf'," & "Move '" & Replace(backupdbInfo.Rows(1).Item("LogicalName").ToString, "'", "''") & "' TO '" & Replace(InstallationPath, "'", "''") & dataFolder & Replace(backupdbInfo.Rows(1).Item("LogicalName").ToString, "'", "''") & ".ldf', replace"
                             WriteSetupLog("I", "Restoring " + dbName + " database", "frmInstaller", "dbcreation", True)
                             cdb.ExecuteQry(bkupsetpath, Nothing, True, "")
                             WriteSetupLog("I", dbName + " database restoration completed", "frmInstaller", "dbcreation", True)
@@ -950,7 +951,7 @@ Public Class RestoreDb
                 Case "RPOS7"
                     product = "RPOS7"
                 Case "MEDISHOPDB"
-                    product = "RPOS6"
+                    product = "RPOS6.5"
 
                 Case "RAYMEDI"
                     product = "DE6"
@@ -971,11 +972,13 @@ Public Class RestoreDb
             Using sc As ServiceController = New ServiceController("MSSQL$SOLBENIA")
                 If tag = "restart" Then
                     WriteSetupLog("I", "restarting SQL", "", "", True)
-                    ' Stop throws if the service is already stopped. That error and any other are
-                    ' ignored by the empty catch.
-                    sc.Stop()
-                    ' WaitForStatus without a timeout can wait indefinitely.
-                    sc.WaitForStatus(ServiceControllerStatus.Stopped)
+                    ' Stop is only called when the service is not already stopped. Any other
+                    ' error is ignored by the empty catch.
+                    If sc.Status <> ServiceControllerStatus.Stopped Then
+                        sc.Stop()
+                        ' WaitForStatus without a timeout can wait indefinitely.
+                        sc.WaitForStatus(ServiceControllerStatus.Stopped)
+                    End If
                     sc.Start()
                     sc.WaitForStatus(ServiceControllerStatus.Running)
                 ElseIf tag = "stop" Then
