@@ -347,10 +347,10 @@ Public Class SystemInformation_cls
         ' Math.Round rounds halves to even, so 2.5 becomes 2. An empty result from getSystemInfo
         ' makes this conversion throw, and the constructor fails.
         ram = Math.Round(Double.Parse(CDbl(getSystemInfo("Win32_OPeratingSystem", "TotalVisibleMemorySize")) / Math.Pow(1024, 2)))
-        ' On a machine with several processors only the last Win32_Processor instance is kept, so
-        ' this is that one processor's core count, not the total.
-        cpucore = Double.Parse(getSystemInfo("Win32_Processor", "numberofcores"))
-        logicalcore = Double.Parse(getSystemInfo("Win32_Processor", "numberoflogicalprocessors"))
+        ' On a machine with several processors the counts of every Win32_Processor instance are
+        ' added, so this is the total across all processors.
+        cpucore = sumSystemInfo("Win32_Processor", "numberofcores")
+        logicalcore = sumSystemInfo("Win32_Processor", "numberoflogicalprocessors")
     End Sub
     Public Function getinfo() As String
         cpu_name = getSystemInfo("Win32_Processor", "name")
@@ -381,9 +381,11 @@ Public Class SystemInformation_cls
     ''' </summary>
     Private Shared Function getSystemInfo(ByVal mgmt_search As String, ByVal key As String) As String
         Dim searcher As ManagementObjectSearcher = New ManagementObjectSearcher("select * from " & mgmt_search)
+        Dim results As ManagementObjectCollection = Nothing
         Dim value As String = ""
         Try
-            For Each queryObj As ManagementObject In searcher.Get()
+            results = searcher.Get()
+            For Each queryObj As ManagementObject In results
                 For Each propData As PropertyData In queryObj.Properties
                     ' Property names are compared without regard to case, so "numberofcores"
                     ' matches NumberOfCores. When several instances exist, the last matching value
@@ -397,7 +399,21 @@ Public Class SystemInformation_cls
             Next
         Catch ex As Exception
             WriteSetupLog("I", ex.ToString, "SystemInformation", "getSystemInfo", True)
+        Finally
+            If results IsNot Nothing Then results.Dispose()
+            searcher.Dispose()
         End Try
         Return value
+    End Function
+    Private Shared Function sumSystemInfo(ByVal mgmt_search As String, ByVal key As String) As Double
+        Dim total As Double = 0
+        Using searcher As ManagementObjectSearcher = New ManagementObjectSearcher("select * from " & mgmt_search)
+            Using results As ManagementObjectCollection = searcher.Get()
+                For Each queryObj As ManagementObject In results
+                    total += Double.Parse(queryObj(key).ToString())
+                Next
+            End Using
+        End Using
+        Return total
     End Function
 End Class
