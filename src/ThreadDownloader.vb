@@ -65,7 +65,7 @@ Public Class ThreadDownloader
             Dim objJarray As JArray = JArray.Parse(restoreFileChunks)
             downloadThreadPool(objJarray)
         Catch ex As Exception
-
+            WriteSetupLog("I", "restore response could not be read : " & ex.Message, "", "", True)
         End Try
 
     End Function
@@ -126,7 +126,9 @@ Public Class ThreadDownloader
                         d_obj.status = "started"
                         d_obj.starttime = Date.Now
                         d_obj.md5 = md5
-                        downObjList.Add(d_obj)
+                        SyncLock downObjList
+                            downObjList.Add(d_obj)
+                        End SyncLock
                         ' The thread is named after its slot index.
                         t1.Name = pid
                         t1.Start(d_obj)
@@ -186,15 +188,17 @@ Public Class ThreadDownloader
 waitforComp:
         allposdone = True
 
-        For i As Integer = 0 To boolarray.Count - 1
-            If boolarray(i) = 0 Then
-                allposdone = True
-            Else
-                allposdone = False
-                Exit For
-            End If
+        SyncLock boolarray
+            For i As Integer = 0 To boolarray.Count - 1
+                If boolarray(i) = 0 Then
+                    allposdone = True
+                Else
+                    allposdone = False
+                    Exit For
+                End If
 
-        Next
+            Next
+        End SyncLock
 
         If allposdone = False Then
             GoTo waitforComp
@@ -317,22 +321,24 @@ waitforComp:
                 client.QueryString.Add("starttime", starttime)
 
                 client.DownloadFile(New Uri(url), filepath)
-                ' getMD5hash returns uppercase hex, so both sides are lowercased before comparing.
-                ' A mismatch leaves the part "started".
-                If findMd5(filepath).ToLower = md5.ToLower Then
+                ' getMD5hash returns uppercase hex, so the comparison ignores case.
+                ' A mismatch, or a hash that could not be computed, leaves the part "started".
+                If String.Equals(findMd5(filepath), md5, StringComparison.OrdinalIgnoreCase) Then
                     updateDownloadStatus(Path.GetFileName(id), "completed")
                 End If
                 Try
+                    SyncLock downObjList
 
-                    ' The progress counter never exceeds totalchunk.
-                    If frmInstaller.totalchunk > frmInstaller.prgprog Then
+                        ' The progress counter never exceeds totalchunk.
+                        If frmInstaller.totalchunk > frmInstaller.prgprog Then
 
-                        frmInstaller.prgprog += 1
-                    End If
+                            frmInstaller.prgprog += 1
+                        End If
 
-                    ' The status file is rewritten after each part so an interrupted install can
-                    ' resume from the last finished part.
-                    File.WriteAllText(InstallationPath & "\CloudDirectory\" & jsonFileName, JsonConvert.SerializeObject(downObjList).ToString)
+                        ' The status file is rewritten after each part so an interrupted install can
+                        ' resume from the last finished part.
+                        File.WriteAllText(InstallationPath & "\CloudDirectory\" & jsonFileName, JsonConvert.SerializeObject(downObjList).ToString)
+                    End SyncLock
                 Catch ex As Exception
 
                 End Try
@@ -355,6 +361,10 @@ waitforComp:
                     iserror = True
                     gonext = False
                 End If
+            Else
+                updateFreeThread(pid)
+                iserror = True
+                gonext = False
             End If
 
         End Try
@@ -423,11 +433,13 @@ waitforComp:
     ''' <param name="state">updated state</param>
     ''' <remarks></remarks>
     Private Sub updateDownloadStatus(ByVal fileid As String, ByVal state As String)
-        For Each d_obj As downobj In downObjList
-            If d_obj.fileid = fileid Then
-                d_obj.status = state
-            End If
-        Next
+        SyncLock downObjList
+            For Each d_obj As downobj In downObjList
+                If d_obj.fileid = fileid Then
+                    d_obj.status = state
+                End If
+            Next
+        End SyncLock
     End Sub
 
 
@@ -438,11 +450,13 @@ waitforComp:
     ''' <remarks></remarks>
     Private Sub updateFreeThread(ByVal pid As Integer)
         ' A pid outside 0 to 4 changes nothing.
-        For i As Integer = 0 To boolarray.Count - 1
-            If i = pid Then
-                boolarray(i) = 0
-            End If
-        Next
+        SyncLock boolarray
+            For i As Integer = 0 To boolarray.Count - 1
+                If i = pid Then
+                    boolarray(i) = 0
+                End If
+            Next
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -454,12 +468,14 @@ waitforComp:
         ' Returns the lowest free slot index, or -1 when all five slots are busy.
         Dim pid As Integer = -1
 
-        For i As Integer = 0 To boolarray.Count - 1
-            If boolarray(i) = 0 Then
-                Return i
-            End If
+        SyncLock boolarray
+            For i As Integer = 0 To boolarray.Count - 1
+                If boolarray(i) = 0 Then
+                    Return i
+                End If
 
-        Next
+            Next
+        End SyncLock
         Return pid
     End Function
     ''' <summary>
@@ -468,11 +484,13 @@ waitforComp:
     ''' <param name="pid">pool id used</param>
     ''' <remarks></remarks>
     Private Sub updateUsedThread(ByVal pid As Integer)
-        For i As Integer = 0 To boolarray.Count - 1
-            If i = pid Then
-                boolarray(i) = 1
-            End If
-        Next
+        SyncLock boolarray
+            For i As Integer = 0 To boolarray.Count - 1
+                If i = pid Then
+                    boolarray(i) = 1
+                End If
+            Next
+        End SyncLock
     End Sub
 
     ''' <summary>
@@ -520,6 +538,7 @@ Public Class MD5HashValue
             Return sb.ToString
 
         Catch ex As Exception
+            WriteSetupLog("I", "md5 could not be computed for " & strPath & " : " & ex.Message, "", "", True)
         Finally
             fs = Nothing
             sb = Nothing
