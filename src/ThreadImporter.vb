@@ -35,6 +35,7 @@ Public Class ThreadImporter
     Private strTranYearList As String
     Private rc As New Integer
     Public Shared completedRowCount As Integer
+    Private Shared ReadOnly countLock As New Object
 
     Public Shared isimporterror As Boolean = False
     Public localImportedCountPerDatabase As Integer
@@ -124,14 +125,14 @@ Public Class ThreadImporter
                 Dim tab As String = tabname
                 ' The year list from the constructor is replaced by the tran years of the matching
                 ' entry in connect_db_list.
-                Me.strTranYearList = ""
+                Dim yearList As String = ""
                 For Each db In frmInstaller.connect_db_list
                     If db.DBName = dbname Then
                         For Each item As String In db.tranYears
-                            If (Me.strTranYearList = "") Then
-                                Me.strTranYearList = item
+                            If (yearList = "") Then
+                                yearList = item
                             Else
-                                Me.strTranYearList = Me.strTranYearList & "," & item
+                                yearList = yearList & "," & item
                             End If
                         Next
                     End If
@@ -139,18 +140,18 @@ Public Class ThreadImporter
                 Dim arr() As String
                 ' A single year has no comma and takes the else branch; an empty list appends
                 ' nothing to the name.
-                If (strTranYearList.Contains(",")) Then
+                If (yearList.Contains(",")) Then
 
                     Dim count As Integer
 
-                    arr = Split(Me.strTranYearList, ",")
+                    arr = Split(yearList, ",")
                     For count = 0 To arr.Count - 1
                         tabname = tab & arr(count)
                         filefullpath = Me.dataDirPath & "\" & Me.dbname & "\" & tabname
                         Me.insertintotable(filefullpath, Me.dbname, tabname)
                     Next
                 Else
-                    tabname = tabname & Me.strTranYearList
+                    tabname = tabname & yearList
                     filefullpath = Me.dataDirPath & "\" & Me.dbname & "\" & tabname
                     Me.insertintotable(filefullpath, Me.dbname, tabname)
                 End If
@@ -199,21 +200,21 @@ Public Class ThreadImporter
 
         Dim connectionString As String = "Persist Security Info=true; User id=sa;password=YOUR_PASSWORD;Initial Catalog=" & schemaName & ";data source=.\gft"
         connexion.ConnectionString = connectionString
-        connexion.Open()
-        ' get the column name and column type for the basetable
-
-        '' to get the column list of the table
-        Dim quotedSchema As String = "[" & schemaName.Replace("]", "]]") & "]"
-        ' Columns are read from the target database catalogue; the table name goes in as a
-        ' parameter and the database name is bracket-quoted with "]" doubled.
-        Dim columnCommand As New SqlCommand("select name,user_type_id from " & quotedSchema & ".sys.columns where object_id = (select object_id from " & quotedSchema & ".sys.tables where name = @tablename )", connexion) With {.CommandTimeout = 1000000}
-        columnCommand.Parameters.AddWithValue("@tablename", tablename)
-        dr = columnCommand.ExecuteReader()
-        fromDB = New DataTable
-        fromDB.Load(dr)
-        columnList = New List(Of DataRow)(fromDB.Select())
-        fromDB = Nothing
         Try
+            connexion.Open()
+            ' get the column name and column type for the basetable
+
+            '' to get the column list of the table
+            Dim quotedSchema As String = "[" & schemaName.Replace("]", "]]") & "]"
+            ' Columns are read from the target database catalogue; the table name goes in as a
+            ' parameter and the database name is bracket-quoted with "]" doubled.
+            Dim columnCommand As New SqlCommand("select name,user_type_id from " & quotedSchema & ".sys.columns where object_id = (select object_id from " & quotedSchema & ".sys.tables where name = @tablename )", connexion) With {.CommandTimeout = 1000000}
+            columnCommand.Parameters.AddWithValue("@tablename", tablename)
+            dr = columnCommand.ExecuteReader()
+            fromDB = New DataTable
+            fromDB.Load(dr)
+            columnList = New List(Of DataRow)(fromDB.Select())
+            fromDB = Nothing
             Using sReader As New StreamReader(fileName)
                 ' The first CSV line is a header, fields are comma separated, and the buffer holds
                 ' 10000000 characters.
@@ -249,8 +250,10 @@ Public Class ThreadImporter
                 bulk.Close()
                 connexion.Close()
                 ' status of the progress bar incremented by + 1
-                frmInstaller.rowCount += 1
-                completedRowCount += 1
+                SyncLock countLock
+                    frmInstaller.rowCount += 1
+                    completedRowCount += 1
+                End SyncLock
 
                 ' Interlocked because several workers finish at once; with importCountForADb 12,
                 ' the twelfth completed file stops the dispatch loop.
@@ -269,6 +272,7 @@ Public Class ThreadImporter
             Throw ex
         Finally
             csv = Nothing
+            If bulk IsNot Nothing Then bulk.Close()
             bulk = Nothing
             fromDB = Nothing
             connexion.Close()
