@@ -94,7 +94,7 @@ Retry:
             Return con
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Function
@@ -139,6 +139,10 @@ Retry:
             WriteSetupLog("", ex.Message, "clsClientInstallation", "download_file", True)
             Return False
 
+        Finally
+            If fs IsNot Nothing Then
+                fs.Close()
+            End If
         End Try
 
     End Function
