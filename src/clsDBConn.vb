@@ -37,7 +37,9 @@ Public Class clsDBConn
             End If
             comm.Connection = ConnObj
         Catch ex As Exception
-            ConnObj.Close()
+            If ConnObj IsNot Nothing Then
+                ConnObj.Close()
+            End If
             WriteSetupLog("E", ex.Message, "clsConnection", "DBConnection", True)
             End
         Finally
@@ -240,21 +242,31 @@ Public Class clsDBConn
 
 
     ''' <summary>
-    ''' Rebuilds ConnObj for dbName and always uses SqlClient. Writes the first row's value over
+    ''' Rebuilds ConnObj for dbName and uses SqlClient or OLE DB by EvaluationMode. Writes the first row's value over
     ''' localdata.ini under InstallationPath. The return value is always Nothing.
     ''' </summary>
     Public Function GetBlob(ByVal dbName As String) As DataTable
         DBConnection(dbName)
 
-        Dim comm = New SqlCommand("select mld_local_data from med_local_data", ConnObj)
-        ConnObj.Open()
-
-        Dim blobData() As Byte = comm.ExecuteScalar()
-        If blobData IsNot Nothing Then
-            System.IO.File.WriteAllBytes(InstallationPath + "\localdata.ini", blobData)
+        Dim comm
+        If EvaluationMode = "live" Then
+            comm = New SqlCommand("select mld_local_data from med_local_data", ConnObj)
         Else
-            MsgBox("Localdata.ini meta data record is empty in Alrelin database [med_local_data]", MsgBoxStyle.Information)
+            comm = New OleDbCommand("select mld_local_data from med_local_data", ConnObj)
         End If
+        Try
+            ConnObj.Open()
+
+            Dim blobData() As Byte = comm.ExecuteScalar()
+            If blobData IsNot Nothing Then
+                System.IO.File.WriteAllBytes(InstallationPath + "\localdata.ini", blobData)
+            Else
+                MsgBox("Localdata.ini meta data record is empty in Alrelin database [med_local_data]", MsgBoxStyle.Information)
+            End If
+        Finally
+            ConnObj.Close()
+            comm.Dispose()
+        End Try
         Return Nothing
     End Function
 
@@ -359,6 +371,8 @@ Public Class clsDBConn
             dtr = comm.ExecuteReader
             dt = New DataTable
             dt.Load(dtr)
+            dtr.Close()
+            ConnObj.Close()
             Return True
         Catch ex As Exception
             WriteSetupLog("I", "Test Connection : " & ex.Message, "clsConnection", "testConnection", True)
@@ -374,7 +388,7 @@ Public Class clsDBConn
                 server_ip = _server_ip
             End If
 
-            DBConnection()
+            DBConnection(database)
             Dim dt As New DataTable
             Dim dtr
             Dim comm
@@ -390,6 +404,8 @@ Public Class clsDBConn
 
             dt = New DataTable
             dt.Load(dtr)
+            dtr.Close()
+            ConnObj.Close()
             Return True
         Catch ex As Exception
             ' SqlClient network errors 26 and 40 cover an instance that cannot be located or
@@ -447,7 +463,8 @@ Public Class clsDBConn
             ' The provider is chosen from the sqltype value in localdata.ini, not from
             ' EvaluationMode.
             If fndecript(ReadIniValue(setupExePath & "\localdata.ini", "local", "sqltype"), "INI_KEY_PLACEHOLDER").ToString().ToLower() = "localdb" Then
-                comm = New OleDbCommand(CStr(ConnObj))
+                comm = New OleDbCommand
+                comm.Connection = ConnObj
             Else
                 comm = New SqlClient.SqlCommand
                 comm.Connection = ConnObj
@@ -481,7 +498,7 @@ Public Class clsDBConn
             Dim lst As New List(Of String)(Parameters.Keys)
 
             For Each key As String In lst
-                output(key) = comm.Parameters.Item(2).value
+                output(key) = comm.Parameters.Item(key).value
             Next
 
 
