@@ -12,9 +12,11 @@ Public Class clsHashValue
 
             Dim md5 As New MD5CryptoServiceProvider
 
-            md5.ComputeHash(fs)
-
-            fs.Close()
+            Try
+                md5.ComputeHash(fs)
+            Finally
+                fs.Close()
+            End Try
 
             Dim hash As Byte() = md5.Hash
 
