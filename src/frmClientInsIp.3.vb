@@ -421,7 +421,7 @@ Partial Public Class frmClientInsIp
             End If
 
         Catch ex As Exception
-
+            WriteSetupLog("E", ex.Message, "frmClientInsIp_Load", "client_installation")
         End Try
 
     End Sub
