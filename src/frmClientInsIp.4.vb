@@ -43,25 +43,28 @@ Partial Public Class frmClientInsIp
             End If
             createLocaldata()
             ' Each product has its own key name, used in both localdata.ini and
-            ' HKCU\Software\EvveVo. CreateSubKey comes first because OpenSubKey returns Nothing
-            ' when the key does not exist.
+            ' HKCU\Software\EvveVo. CreateSubKey opens the key for writing, creating it when it
+            ' does not exist.
             If SOLBENIA_ProductName = "RPOS7" Then
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "RPOS7PATH", InstallationPath)
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-                Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("RPOS7PATH", InstallationPath)
+                Using evveVoKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
+                    evveVoKey.SetValue("RPOS7PATH", InstallationPath)
+                End Using
             ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "RPOSPATH", InstallationPath)
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-                Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("RPOSPATH", InstallationPath)
+                Using evveVoKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
+                    evveVoKey.SetValue("RPOSPATH", InstallationPath)
+                End Using
             ElseIf SOLBENIA_ProductName = "DE6" Then
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "DEPATH", InstallationPath)
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
                 ' Only DE6 also stores the trimmed product key, encrypted, under "Scathed".
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "Scathed", fnencrypt(Trim(productKey), "<ENCRYPTION_KEY>"))
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-                Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("DEPATH", InstallationPath)
+                Using evveVoKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
+                    evveVoKey.SetValue("DEPATH", InstallationPath)
+                End Using
             End If
 
             ' A selected backup is restored in place of creating a new database. A failed
@@ -230,8 +233,7 @@ Partial Public Class frmClientInsIp
                     WriteSetupLog("Installation process started of " & baseSetupFilePath & "in " & InstallationPath, "frmClientInsIp_Load", "Installation", "", True)
                     Dim intPID As Integer = procInfo.Id
                     ' Polls with DoEvents so the form stays responsive while the setup runs. The
-                    ' flag is set from inside this loop, so it only changes if the process is
-                    ' still running at the first check.
+                    ' flag is also set after the loop, once the setup has exited with code zero.
                     While procInfo.HasExited = False
                         Application.DoEvents()
                         isPosAlreadyNotInsalled = True
@@ -240,6 +242,7 @@ Partial Public Class frmClientInsIp
                     If procInfo.ExitCode <> 0 Then
                         End
                     End If
+                    isPosAlreadyNotInsalled = True
                 End If
             End If
             WriteSetupLog("Installation Completed.", "frmClientInsIp_Load", "Installation", "", True)
@@ -282,6 +285,7 @@ Partial Public Class frmClientInsIp
                     fileCount += 1
                     totalZipFileSize += en.UncompressedSize
                 Next
+                blobzip.Dispose()
                 ' The bar counts in thousands of bytes. For example, 2,500,000 bytes in total
                 ' gives a Maximum of 2500.
                 pgNTinsContious.Maximum = totalZipFileSize / 1000
@@ -290,7 +294,7 @@ Partial Public Class frmClientInsIp
                 lblInstallStatus.Text = "Extraction In Progress.."
                 WriteSetupLog("Unzipping Zip file.", "frmClientInsIp_Load at " & Environment.CurrentDirectory, "call_Reinstall_or_Clientinstall", "", True)
 
-                If Directory.Exists(Environment.CurrentDirectory & "EvveVoRPOS7") Then Directory.Delete(Environment.CurrentDirectory & "EvveVoRPOS7")
+                If Directory.Exists(Environment.CurrentDirectory & "\EvveVoRPOS7") Then Directory.Delete(Environment.CurrentDirectory & "\EvveVoRPOS7", True)
                 Unzip(Environment.CurrentDirectory & "\CLIENT_INSTALL_SOLBENIA.zip", Environment.CurrentDirectory)
             Catch ex As Exception
 
@@ -446,7 +450,7 @@ Partial Public Class frmClientInsIp
 
     Private Sub cmdBrowse_Click(sender As Object, e As EventArgs) Handles cmdBrowse.Click
         Dim FBD As New FolderBrowserDialog
-        FBD.SelectedPath = "%PROGRAMFILES%"
+        FBD.SelectedPath = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
         If FBD.ShowDialog() = DialogResult.OK Then
             ' Both restoreInstallPath and InstallationPath take the chosen folder. The drive box
             ' shows its root.
