@@ -147,6 +147,8 @@ Partial Public Class frmClientInsIp
                 strSQl = "select cn_ctr_code from counter_name where cn_ctr_code <> 'SERVE' AND CN_CTR_TAG = 'N'"
             ElseIf SOLBENIA_ProductName = "RPOS7" Then
                 strSQl = "select cn_ctr_code from counter_name where cn_ctr_code <> 'SERVE' and cn_active = 'Y'"
+            Else
+                strSQl = "select cn_ctr_code from counter_name where cn_ctr_code <> 'SERVE'"
             End If
             dtLoadDrug = cdbObj.GetDataTable(strSQl, Nothing)
 
@@ -318,8 +320,7 @@ Partial Public Class frmClientInsIp
                 ' leave the bar untouched.
                 If InstallType = "REINSTALL" Then
                     AddHandler zip.ExtractProgress, AddressOf zip_ExtractProgress
-                End If
-                If ServerType = "C" Then
+                ElseIf ServerType = "C" Then
                     AddHandler zip.ExtractProgress, AddressOf zip_ExtractProgress
                 End If
 
