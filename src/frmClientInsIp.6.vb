@@ -56,12 +56,12 @@ Partial Public Class frmClientInsIp
             Dim dotnet_version As String = GetVersionFromRegistry()
             Dim os_name As String = getOsName()
             Dim os_version As String = Environment.OSVersion.Version.Major
-        ' OpenMode.Output truncates any existing Installed.ini. File number 1 must not be open
-        ' anywhere else while this runs.
-        FileOpen(1, InstallationPath & "\Installed.ini", OpenMode.Output)
         ' Each line is "Key-value", split on the first hyphen. writeInstalledini appends further
         ' lines to this same file, so this block has to be written first.
         If ServerType = "C" Then
+            ' OpenMode.Output truncates any existing Installed.ini. File number 1 must not be open
+            ' anywhere else while this runs.
+            FileOpen(1, InstallationPath & "\Installed.ini", OpenMode.Output)
             PrintLine(1, "ShopName-")
                 PrintLine(1, "LicNo-.")
                 PrintLine(1, "Corporate-")
@@ -95,6 +95,7 @@ Partial Public Class frmClientInsIp
         Catch ex As Exception
             ' Failures are only logged. The caller gets no signal that Installed.ini or
             ' DotNetVersion.ini was not written.
+            FileClose(1)
             WriteSetupLog("E", ex.Message, "frmSetupWizard", "createINI")
         End Try
 
@@ -129,10 +130,10 @@ Partial Public Class frmClientInsIp
                 myFileVersionInfo =
                    FileVersionInfo.GetVersionInfo(baseSetupFilePath)
 
-                ' A file with no FileDescription makes ToUpper throw. The Catch below then logs
-                ' the error, and the selection keeps the path stored above.
-                If myFileVersionInfo.FileDescription.ToUpper.Contains("SETUP") = False Then
+                ' A file with no FileDescription is rejected as not a valid setup file.
+                If myFileVersionInfo.FileDescription Is Nothing OrElse myFileVersionInfo.FileDescription.ToUpper.Contains("SETUP") = False Then
                     MsgBox("This is not a valid setup file. Please choose any setup with version " + SOLBENIA_ProductName + ". If you do not have, uncheck the local file option and download the same to proceed.", MsgBoxStyle.Critical)
+                    baseSetupFilePath = ""
                     cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                     tip = Nothing
                     Exit Sub
@@ -207,6 +208,7 @@ Partial Public Class frmClientInsIp
                 ' RPOS6.5 at least 6583; other products skip this check.
                 If (SOLBENIA_ProductName = "RPOS7" And Val(myFileVersionInfo.ProductVersion) < 90) Or (SOLBENIA_ProductName = "RPOS6.5" And Val(myFileVersionInfo.ProductVersion) < 6583) Then
                     MsgBox("This installer will not support this version of the setup. Please choose any setup with version " + SOLBENIA_ProductName + " " & IIf(SOLBENIA_ProductName = "RPOS7", "RC90", "6583") & " and above." & vbNewLine & " If you do not have, uncheck the local file option and download the same to proceed.", MsgBoxStyle.OkOnly)
+                    baseSetupFilePath = ""
                     cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                     tip = Nothing
                     Exit Sub
@@ -237,7 +239,8 @@ Partial Public Class frmClientInsIp
         end_time = DateTime.Now
         ' Speed is the bytes received so far divided by the seconds since file sizes were
         ' calculated.
-        Dim speed As String = FileDownloader.FormatSizeBinary(CLng((downloader.TotalProgress) / (end_time - start_time).TotalSeconds), 2) & "/sec"
+        Dim elapsed As Double = (end_time - start_time).TotalSeconds
+        Dim speed As String = FileDownloader.FormatSizeBinary(If(elapsed > 0, CLng((downloader.TotalProgress) / elapsed), 0L), 2) & "/sec"
         ' Progress is redrawn only when the byte total is not an exact multiple of 1000.
         If downloader.TotalProgress Mod 1000 = 0 Then
 
