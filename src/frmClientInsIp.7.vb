@@ -80,8 +80,8 @@ Partial Public Class frmClientInsIp
 
                     WriteSetupLog("I", "Sql installation finished", "sql finished")
                     ' The service name must match INSTANCENAME in the setup arguments. Shell
-                    ' returns without waiting for sc.exe by default.
-                    Shell(Environment.SystemDirectory + "\sc.exe config MSSQL$SOLBENIA obj= LocalSystem password= """ & " type= own type= interact", AppWinStyle.Hide)
+                    ' waits for sc.exe to finish before the restart.
+                    Shell(Environment.SystemDirectory + "\sc.exe config MSSQL$SOLBENIA obj= LocalSystem password= """"" & " type= own type= interact", AppWinStyle.Hide, True)
                     WriteSetupLog("I", "Starting sql restart during sql installation ", "frmsetupwizard", "cmdstart_click")
                     restartSQLservice("restart")
                     ' This gives the restarted service time to accept logins before the password
@@ -185,13 +185,13 @@ Partial Public Class frmClientInsIp
                         End If
                     Next
                 End If
-                sqlsetupPath = txtLogFile.FileName
-                Set_enableButton(btnProceed)
                 If Not isSQLFile Then
                     MsgBox("Not a valid SQL setup file selected.", MsgBoxStyle.Information)
                     cmdSelectSQL.BackgroundImage = My.Resources.SQL_Normal
                     Exit Sub
                 Else
+                    sqlsetupPath = txtLogFile.FileName
+                    Set_enableButton(btnProceed)
                     cmdSelectSQL.BackgroundImage = My.Resources.SQL_Selected
                     btnProceed.Text = "Install Sql"
                 End If
@@ -293,7 +293,7 @@ Partial Public Class frmClientInsIp
                 Dim backupstr As String
                 restoreDbPath = ""
                 backupstr = serverPath + "/license_module/get_latest_version_url.php?"
-                FolderBrowserDialog1.SelectedPath = "%PROGRAMFILES%"
+                FolderBrowserDialog1.SelectedPath = Environment.ExpandEnvironmentVariables("%PROGRAMFILES%")
 
                 If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
 
@@ -356,7 +356,8 @@ Partial Public Class frmClientInsIp
                     Dim allZipedDirectories1 As IO.DirectoryInfo() = dir_Zip_extract_rposdb1.GetDirectories()
 
                     ' restoreDbPath ends up as the last subfolder GetDirectories returns. With no
-                    ' subfolders it keeps the zip file's own path.
+                    ' subfolders it keeps the extraction folder.
+                    zippath_rposdb = restoreDbPath
                     For Each dir As IO.DirectoryInfo In allZipedDirectories1
                         zippath_rposdb = dir.FullName
 
@@ -412,7 +413,7 @@ Partial Public Class frmClientInsIp
                     dbVerFromClient = textonly
 
                     If remaining <> "" Then
-                        dbVerFromClient = version + "_" + remaining
+                        dbVerFromClient = textonly + "_" + remaining
                     End If
                 Else
                     SOLBENIA_ProductName = "DE6"
@@ -439,7 +440,9 @@ Partial Public Class frmClientInsIp
                 Set_enableButton(btnProceed)
             End If
         Catch ex As Exception
-            WriteSetupLog("I", "Browse DB clicked", "frmBrowseDb", "browseDbClick")
+            WriteSetupLog("I", "Browse DB clicked " & ex.ToString, "frmBrowseDb", "browseDbClick")
+            MsgBox("The selected database backup could not be analyzed. Kindly choose the correct database backup.")
+            Set_enableButton(browseDb)
 
         End Try
     End Sub
