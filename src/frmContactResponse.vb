@@ -32,7 +32,9 @@ Public Class frmContactResponse
                     Using stream As IO.Stream = webResponse.GetResponseStream()
                         ' Copying into a new Bitmap keeps the image usable after the response
                         ' stream is closed at End Using.
-                        img = New Bitmap(Image.FromStream(stream))
+                        Using source As Image = Image.FromStream(stream)
+                            img = New Bitmap(source)
+                        End Using
                     End Using
                 End Using
 
