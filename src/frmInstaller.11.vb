@@ -215,6 +215,7 @@ Partial Public Class frmInstaller
                     Emailid = splitedmailString(m).ToString().Trim()
 
                     getCustIdinfo = True
+                    Exit For
 
                 End If
             Next
