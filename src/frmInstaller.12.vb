@@ -270,6 +270,7 @@ Partial Public Class frmInstaller
             Dim RegKey As RegistryKey
             RegKey = Registry.CurrentUser.OpenSubKey("Software\" & regNode, True)
             RegKey.SetValue("BizConf", "completed")
+            RegKey.Close()
         Catch ex As Exception
             WriteSetupLog("E", ex.Message, "frmSetupWizard", "createINI", True)
         End Try
