@@ -241,6 +241,7 @@ Partial Public Class frmInstaller
                 Else
                     lblVerticalWarning.Visible = False
                 End If
+                cmbCountry.Items.Clear()
                 For p As Integer = 1 To CountryList.Count - 1
                     cmbCountry.Items.Add(CountryList(p))
                 Next
