@@ -238,10 +238,10 @@ Partial Public Class frmInstaller
 
 
   Private Sub cmbDrive_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDrive.SelectedIndexChanged
-    Dim drive_freedisp As Long
+    Dim drive_freedisp As Double
 
-    ' drive_freedisp is a Long, so the rounded figure becomes a whole number. For example, 4.6 GB
-    ' shows and tests as 5, and 4.4 GB as 4.
+    ' drive_freedisp keeps two decimal places. For example, 4.6 GB shows and tests as 4.6, and
+    ' 4.4 GB as 4.4.
     drive_freedisp = Math.Round(My.Computer.FileSystem.GetDriveInfo(cmbDrive.Text).AvailableFreeSpace / 1024 / 1024 / 1024, 2)
     ' Drive names end in a backslash, so "D:\" gives "D:\EvveVo".
     txtbrowse.Text = cmbDrive.Text & "EvveVo"
