@@ -20,13 +20,13 @@ Partial Public Class frmInstaller
             pBarTotalProgress.Visible = True
             pBarTotalProgress.Style = ProgressBarStyle.Continuous
             fileCount = 0
-            Dim ZipFiles As ZipFile = New ZipFile
-            ZipFiles = ZipFile.Read(txtClonepath.Text)
-            Dim e As ZipEntry
-            For Each e In ZipFiles
-                fileCount += 1
-                totalZipFileSize = totalZipFileSize + e.UncompressedSize
-            Next
+            Using ZipFiles As ZipFile = ZipFile.Read(txtClonepath.Text)
+                Dim e As ZipEntry
+                For Each e In ZipFiles
+                    fileCount += 1
+                    totalZipFileSize = totalZipFileSize + e.UncompressedSize
+                Next
+            End Using
 
             ' Maximum is in kilobytes of uncompressed data. For example, 250,000,000 bytes gives
             ' 250,000. Dividing by 1000 keeps the value within Integer range for archives of up to
@@ -109,14 +109,18 @@ Partial Public Class frmInstaller
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "RPOS7PATH", InstallationPath)
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
                 ' The key is created first so that OpenSubKey does not return Nothing.
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-                Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("RPOS7PATH", InstallationPath)
+                Registry.CurrentUser.CreateSubKey("Software\EvveVo").Close()
+                Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\EvveVo", True)
+                    regKey.SetValue("RPOS7PATH", InstallationPath)
+                End Using
             ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                 cdbObj.ExecuteQry("UPDATE medishopdb..MED_INV_CONFIG SET MIC_CAT_NAME='" & Replace(InstallationPath, "'", "''") & "' where MIC_TYPE='RPTPATH'", Nothing, True, "")
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "RPOSPATH", InstallationPath)
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-                Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("RPOSPATH", InstallationPath)
+                Registry.CurrentUser.CreateSubKey("Software\EvveVo").Close()
+                Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\EvveVo", True)
+                    regKey.SetValue("RPOSPATH", InstallationPath)
+                End Using
             ElseIf SOLBENIA_ProductName = "DE6" Then
                 cdbObj.ExecuteQry("UPDATE Alrelin..MED_INV_CONFIG SET MIC_CAT_NAME='" & Replace(InstallationPath, "'", "''") & "' where MIC_TYPE='RPTPATH'", Nothing, True, "")
 
@@ -125,8 +129,10 @@ Partial Public Class frmInstaller
 
                 ' Only DE6 stores the encrypted product key in localdata.ini.
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "Scathed", fnencrypt(Trim(productKey), "<ENCRYPTION_KEY>"))
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-                Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("DEPATH", InstallationPath)
+                Registry.CurrentUser.CreateSubKey("Software\EvveVo").Close()
+                Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\EvveVo", True)
+                    regKey.SetValue("DEPATH", InstallationPath)
+                End Using
             End If
 
             cdbObj.ExecuteQry("Delete from " & baseDbName & "..med_request_process where MRP_REQUEST_ID in(500,501,502)", Nothing, True, "")
