@@ -62,6 +62,15 @@ Partial Public Class frmInstaller
                     ReDim outletMob(xmlNoResults.Count)
                     ReDim outletEmail(xmlNoResults.Count)
                     ReDim outletOrderNo(xmlNoResults.Count)
+                Else
+                    ReDim outletAddr(0)
+                    ReDim outletId(0)
+                    ReDim outletName(0)
+                    ReDim outletLocation(0)
+                    ReDim outletEdition(0)
+                    ReDim outletMob(0)
+                    ReDim outletEmail(0)
+                    ReDim outletOrderNo(0)
                 End If
 
                 Dim i As Integer = 0
