@@ -71,7 +71,7 @@ Partial Public Class frmInstaller
 
         Dim jURLs As JArray = JArray.Parse(restoreFileChunks)
         ' Maximum is the last chunk index, so 8 chunks give 0 to 7.
-        PrgConnectTotalCount.Maximum = jURLs.Count - 1
+        Me.Invoke(Sub() PrgConnectTotalCount.Maximum = jURLs.Count - 1)
 
         Dim clsrstr As New ConnectPlusRestore.clsRestore(ProductAlias, custId, customerConnectPlusToken, modCommon.connectServerpath, modCommon.websyncServerpath, modCommon.cp_env)
         ' The chunk folder data_<requestid> must match the folder the caller creates and later
@@ -323,8 +323,8 @@ Partial Public Class frmInstaller
         Dim mob_no As String = txtInstalledBy.Text
 
         If mob_no.Length >= 10 Then
-            ' The number goes into the query string as typed, without encoding.
-            Dim data As String = WebRequest_overrided(serverPath & "/service/process_the_request.php?purpose=employee_info_from_mobile&ph_no=" & mob_no, "GET", "", "")
+            ' The number goes into the query string URL-encoded.
+            Dim data As String = WebRequest_overrided(serverPath & "/service/process_the_request.php?purpose=employee_info_from_mobile&ph_no=" & Uri.EscapeDataString(mob_no), "GET", "", "")
 
             ' An empty reply is treated as no connection. A reply that isn't JSON or lacks status
             ' throws out of this handler.
