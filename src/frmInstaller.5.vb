@@ -69,7 +69,7 @@ Partial Public Class frmInstaller
    "ON T.SCHEMA_ID = S.SCHEMA_ID WHERE SYSOBJECTS.TYPE = 'TR'  AND (OBJECTPROPERTY( ID, 'EXECISINSERTTRIGGER') =1  or OBJECTPROPERTY( ID, 'EXECISDELETETRIGGER') =1) AND OBJECTPROPERTY(ID, 'EXECISTRIGGERDISABLED')=" & state, Nothing)
                 For Each row In tr.Rows
                     WriteSetupLog("I", "For DB name " & connect_db_list(i).DBName & " " & status & " trigger for table " & row("TABLE_NAME").ToString & " and trigger name " & row("TRIGGER_NAME").ToString)
-                    clsDBConn.ExecuteQry("ALTER TABLE  " & row("TABLE_NAME").ToString & " " & status & " TRIGGER " & row("TRIGGER_NAME").ToString, Nothing)
+                    clsDBConn.ExecuteQry("ALTER TABLE  [" & row("TABLE_SCHEMA").ToString & "].[" & row("TABLE_NAME").ToString & "] " & status & " TRIGGER " & row("TRIGGER_NAME").ToString, Nothing)
                 Next
                 WriteSetupLog("I", "Completed for " & connect_db_list(i).DBName)
             Next
@@ -178,6 +178,9 @@ Partial Public Class frmInstaller
             ' ChangeStartMode reports failure through the numeric return code in result, not by
             ' throwing.
             result = objManagementObject.InvokeMethod("ChangeStartMode", args)
+            If Convert.ToInt32(result) <> 0 Then
+                WriteSetupLog("I", "ChangeStartMode failed with return code " & result.ToString())
+            End If
         End Set
     End Property
 
@@ -520,6 +523,7 @@ Partial Public Class frmInstaller
         regkey = Registry.CurrentUser.OpenSubKey("Software\EvveVo", True)
         If regkey IsNot Nothing Then
             prdPathFromReg = regkey.GetValue(Product_Apppath)
+            regkey.Close()
         End If
     End Function
 
