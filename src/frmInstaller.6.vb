@@ -322,7 +322,7 @@ Partial Public Class frmInstaller
         ' Speed is bytes so far divided by seconds since the size calculation finished. For
         ' example, 5,242,880 bytes in 10 s gives 524,288 bytes/sec. The result is rounded to a
         ' whole number when stored.
-        time_second = downloader.TotalProgress / TotalTimeTaken.TotalSeconds
+        time_second = If(TotalTimeTaken.TotalSeconds > 0, downloader.TotalProgress / TotalTimeTaken.TotalSeconds, 0)
 
         Dim speed_text As String
         speed_text = FileDownloader.FormatSizeBinary(time_second, 2) & "/sec"
@@ -417,7 +417,7 @@ Partial Public Class frmInstaller
     Private Sub cmdBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowse.Click
 
         Dim fbd As New FolderBrowserDialog
-        fbd.SelectedPath = "%PROGRAMFILES%"
+        fbd.SelectedPath = Environment.ExpandEnvironmentVariables("%PROGRAMFILES%")
 
         If fbd.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' The drive box shows the root of the chosen folder. For example, "D:\Apps\Pos" gives
