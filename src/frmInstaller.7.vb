@@ -372,7 +372,7 @@ Partial Public Class frmInstaller
                     InstallationPath = txtbrowse.Text & "\" & "EvveVo" & SOLBENIA_ProductName
                 Else
                 End If
-                Directory.CreateDirectory(txtbrowse.Text & "\EvveVo" & SOLBENIA_ProductName)
+                Directory.CreateDirectory(InstallationPath)
             Else
                 Directory.CreateDirectory(InstallationPath)
             End If
