@@ -140,7 +140,7 @@ Public Class frmSysInfo
                 Case "drives"
                     AddDefaultH4(prop.Name)
                     For Each info As JObject In JArray.Parse(prop.Value.ToString)
-                        AddInfo(String.Format("{0} ({1})", info("IDirectory"), info("IName")), String.Format("File System : {0}{1}Total Space : {2}{3}Used Space : {4}", info("File_System"), Environment.NewLine, info("TotalSpace"), Environment.NewLine, info("FreeSpace")))
+                        AddInfo(String.Format("{0} ({1})", info("IDirectory"), info("IName")), String.Format("File System : {0}{1}Total Space : {2}{3}Free Space : {4}", info("File_System"), Environment.NewLine, info("TotalSpace"), Environment.NewLine, info("FreeSpace")))
                     Next
                 Case "networks"
                     AddDefaultH4(prop.Name)
