@@ -68,6 +68,7 @@ Public Class frmadditionalinfo
             TxtAddress3.Text = Address3
             txtCorprateName.Text = corparateName
             TxtPhone.Text = PhoneNo
+            txtcstno.Text = CstNo
             txtfaxno.Text = FaxNo
             txtWeb.Text = webisteAddress
             txtnarra1.Text = Naration
