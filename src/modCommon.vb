@@ -249,7 +249,15 @@ Module modCommon
                 info.WindowStyle = ProcessWindowStyle.Hidden
 
 
-                Process.Start(info)
+                Using p As Process = Process.Start(info)
+                    If p IsNot Nothing Then
+                        If TimeOutValue > 0 Then
+                            Return p.WaitForExit(CInt(Math.Min(TimeOutValue, Integer.MaxValue)))
+                        End If
+                        p.WaitForExit()
+                        Return True
+                    End If
+                End Using
             End If
         Catch ex As Exception
             Throw ex
@@ -284,6 +292,7 @@ Module modCommon
             End If
             ' ShowDialog is modal and blocks the caller until the form closes.
             frm.ShowDialog()
+            frm.Dispose()
         End If
     End Sub
     Public Function ReadIniValue(ByVal INIpath As String, ByVal KEY As String, ByVal Variable As String) As String
@@ -318,7 +327,7 @@ Module modCommon
         Dim maxInt As Integer
         ' An empty machine name opens the local registry. Only subkeys whose names start with "v"
         ' are examined below.
-        Using ndpKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, "").OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\")
+        Using baseKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenRemoteBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, ""), ndpKey As Microsoft.Win32.RegistryKey = baseKey.OpenSubKey("SOFTWARE\Microsoft\NET Framework Setup\NDP\")
             For Each versionKeyName As String In ndpKey.GetSubKeyNames()
                 If versionKeyName.StartsWith("v") Then
 
@@ -374,9 +383,10 @@ Module modCommon
 
                                 End If
                             End If
-
+                            subKey.Close()
                         Next
                     End If
+                    versionKey__1.Close()
                 End If
             Next
             ' Max throws InvalidOperationException when no key qualified, so a machine with no
