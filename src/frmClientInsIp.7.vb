@@ -118,16 +118,18 @@ Partial Public Class frmClientInsIp
 
     ''' <summary>
     ''' tag is "restart", "stop" or "start", and any other value does nothing. WaitForStatus has no
-    ''' timeout, so a service stuck between states blocks here. Every error is swallowed, so if Stop
-    ''' throws during a restart, Start is never reached.
+    ''' timeout, so a service stuck between states blocks here. Every error is swallowed, and a
+    ''' restart stops the service only when it is not already stopped.
     ''' </summary>
     Public Sub restartSQLservice(ByVal tag As String)
         Try
             Using servicecon = New ServiceController("MSSQL$SOLBENIA")
                 If tag = "restart" Then
                     WriteSetupLog("I", "restarting SQL")
-                    servicecon.Stop()
-                    servicecon.WaitForStatus(ServiceControllerStatus.Stopped)
+                    If servicecon.Status <> ServiceControllerStatus.Stopped Then
+                        servicecon.Stop()
+                        servicecon.WaitForStatus(ServiceControllerStatus.Stopped)
+                    End If
                     servicecon.Start()
                     servicecon.WaitForStatus(ServiceControllerStatus.Running)
                 ElseIf tag = "stop" Then

@@ -197,8 +197,10 @@ Partial Public Class frmInstaller
             Using service As New ServiceController("MSSQL$SOLBENIA")
                 If tag = "restart" Then
                     WriteSetupLog("I", "restarting SQL", "", "", True)
-                    service.Stop()
-                    service.WaitForStatus(ServiceControllerStatus.Stopped)
+                    If service.Status <> ServiceControllerStatus.Stopped Then
+                        service.Stop()
+                        service.WaitForStatus(ServiceControllerStatus.Stopped)
+                    End If
                     service.Start()
                     service.WaitForStatus(ServiceControllerStatus.Running)
                 ElseIf tag = "stop" Then
