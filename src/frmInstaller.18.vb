@@ -166,7 +166,7 @@ Partial Public Class frmInstaller
     ''' <summary>
     ''' Restores each database that the clone's list file names (one a line) from folder\name.bak,
     ''' both under InstallationPath, with the data and log files the backup lists (RESTORE
-    ''' FILELISTONLY) moved under InstallationPath\database.
+    ''' FILELISTONLY) moved under InstallationPath\database, or InstallationPath\db for DE6.
     ''' </summary>
     Public Sub restoreDB(ByVal folder As String, ByVal listFile As String)
         Dim listPath As String = InstallationPath & "\" & listFile
@@ -189,9 +189,10 @@ Partial Public Class frmInstaller
                         End Using
                     End Using
                     Dim dataName As String = backupFiles.Rows(0)("LogicalName"), logName As String = backupFiles.Rows(1)("LogicalName")
+                    Dim dataFolder As String = InstallationPath & If(SOLBENIA_ProductName <> "DE6", "\database\", "\db\")
                     ExecuteMasterCommand("RESTORE DATABASE @name FROM DISK = @file WITH MOVE @data TO @mdf, MOVE @log TO @ldf, REPLACE",
-                                         "@name", dbName.Trim, "@file", backupFile, "@data", dataName, "@mdf", InstallationPath & "\database\" & dataName & ".mdf",
-                                         "@log", logName, "@ldf", InstallationPath & "\database\" & logName & ".ldf")
+                                         "@name", dbName.Trim, "@file", backupFile, "@data", dataName, "@mdf", dataFolder & dataName & ".mdf",
+                                         "@log", logName, "@ldf", dataFolder & logName & ".ldf")
                 End If
             Next
         Catch ex As Exception
