@@ -350,19 +350,22 @@ Partial Public Class frmClientInsIp
         If SOLBENIA_ProductName = "RPOS7" Then
             WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "RPOS7PATH", InstallationPath)
             WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
-            Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-            Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("RPOS7PATH", InstallationPath)
+            Using evveVoKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
+                evveVoKey.SetValue("RPOS7PATH", InstallationPath)
+            End Using
         ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
             WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "RPOSPATH", InstallationPath)
             WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
-            Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-            Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("RPOSPATH", InstallationPath)
+            Using evveVoKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
+                evveVoKey.SetValue("RPOSPATH", InstallationPath)
+            End Using
         ElseIf SOLBENIA_ProductName = "DE6" Then
             WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "DEPATH", InstallationPath)
             WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
             WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "Scathed", fnencrypt(Trim(productKey), "<ENCRYPTION_KEY>"))
-            Registry.CurrentUser.CreateSubKey("Software\EvveVo")
-            Registry.CurrentUser.OpenSubKey("Software\EvveVo", True).SetValue("DEPATH", InstallationPath)
+            Using evveVoKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
+                evveVoKey.SetValue("DEPATH", InstallationPath)
+            End Using
         End If
         ' Runs for both purposes. A nonzero exit removes the registry value named by
         ' Product_Apppath and ends the application.

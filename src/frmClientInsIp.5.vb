@@ -102,9 +102,9 @@ Partial Public Class frmClientInsIp
     End Function
 
     Private Sub cmbDrive_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDrive.SelectedIndexChanged
-        ' Bytes become GB rounded to two places, then to a whole number with banker's rounding. So
-        ' 4.5 GB becomes 4 and fails the 5 GB check, while 4.51 GB becomes 5 and passes.
-        Dim space As Long : space = Math.Round(Math.Round((My.Computer.FileSystem.GetDriveInfo(cmbDrive.Text).AvailableFreeSpace) / (1024 * 1024 * 1024), 2))
+        ' Bytes become GB rounded to two places. So 4.5 GB shows and tests as 4.5 and fails the 5 GB
+        ' check.
+        Dim space As Double : space = Math.Round((My.Computer.FileSystem.GetDriveInfo(cmbDrive.Text).AvailableFreeSpace) / (1024 * 1024 * 1024), 2)
         txtBrowse.Text = cmbDrive.Text + "EvveVo"
         If Path.GetPathRoot(System.Environment.SystemDirectory) = cmbDrive.Text Then
             lblfreediskspace.Text = "Drive free space : " & space & " GB" + "  [NOT RECOMMENDED, SINCE ITS A WINDOWS INSTALLED DRIVE]"

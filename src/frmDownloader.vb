@@ -56,7 +56,7 @@ Public Class frmDownloader
 
     Private Sub downloader_ProgressChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles downloader.ProgressChanged
         end_time = DateTime.Now
-        Dim str_sec As String = FileDownloader.FormatSizeBinary(Math.Round(downloader.TotalProgress / (end_time - start_time).TotalSeconds), 2) & "/sec"
+        Dim str_sec As String = FileDownloader.FormatSizeBinary(If((end_time - start_time).TotalSeconds > 0, Math.Round(downloader.TotalProgress / (end_time - start_time).TotalSeconds), 0), 2) & "/sec"
 
         If (downloader.TotalProgress Mod 1000) <> 0 Then
             pb_frmdload.Value = downloader(0)

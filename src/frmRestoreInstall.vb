@@ -491,6 +491,7 @@ Public Class frmRestoreInstall
                         End
 
                     End If
+                    isPosAlreadyNotInsalled = True
                     WriteSetupLog("I", "Installation completed.", "frmRestoreInstall", "", True)
 
                 End If
@@ -510,7 +511,7 @@ Public Class frmRestoreInstall
     Private Sub cmdBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowse.Click
 
         Dim FB As FolderBrowserDialog = New FolderBrowserDialog()
-        FB.SelectedPath = "%PROGRAMFILES%"
+        FB.SelectedPath = Environment.ExpandEnvironmentVariables("%PROGRAMFILES%")
         If FB.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
             cmbDrive.Text = System.IO.Path.GetPathRoot(FB.SelectedPath)
@@ -538,10 +539,11 @@ Public Class frmRestoreInstall
                 t.SetToolTip(cmdSelectPOS, openFileDialog1.FileName)
                 Dim fv As FileVersionInfo = FileVersionInfo.GetVersionInfo(baseSetupFilePath)
                 Dim CompanyName As String = fv.FileDescription
-                If (CompanyName.ToUpper.Contains("SETUP") = False) Then
+                If CompanyName Is Nothing OrElse (CompanyName.ToUpper.Contains("SETUP") = False) Then
                     MsgBox("This is not a valid setup file. Please choose any setup with version " & SOLBENIA_ProductName & _
                            ". If you do not have, uncheck the local file option and download the same to proceed.", _
                            MsgBoxStyle.Critical)
+                    baseSetupFilePath = ""
                     cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                     t = Nothing
 
@@ -615,6 +617,7 @@ Public Class frmRestoreInstall
                 If SOLBENIA_ProductName = "RPOS7" And Val(fv.ProductVersion) < 90 Or SOLBENIA_ProductName = "RPOS6.5" And Val(fv.ProductVersion) < 6583 Then
 
                     MsgBox("This installer will not support this version of the setup. Please choose any setup with version " & SOLBENIA_ProductName & " " & IIf(SOLBENIA_ProductName = "RPOS7", "RC90", "6583") & " and above." & vbCrLf & " If you do not have, uncheck the local file option and download the same to proceed.")
+                    baseSetupFilePath = ""
                     cmdSelectPOS.BackgroundImage = IIf(SOLBENIA_ProductName = "DE6", My.Resources.DE_Normal, My.Resources.POS_Normal)
                     t = Nothing
                     Exit Sub
@@ -648,7 +651,7 @@ Public Class frmRestoreInstall
 
     Private Sub cmbDrive_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDrive.SelectedIndexChanged
 
-        Dim free_space As Long
+        Dim free_space As Double
         free_space = Math.Round(My.Computer.FileSystem.GetDriveInfo(cmbDrive.Text).AvailableFreeSpace / 1024 / 1024 / 1024, 2)
         txtBrowse.Text = cmbDrive.Text + "EvveVo"
         If System.IO.Path.GetPathRoot(System.Environment.SystemDirectory) = cmbDrive.Text Then
@@ -768,7 +771,7 @@ Public Class frmRestoreInstall
 
         Dim speed As String
         end_time = DateTime.Now
-        speed = FileDownloader.FormatSizeBinary(Math.Round(downloader.TotalProgress / (end_time - start_time).TotalSeconds), 2) & "/sec"
+        speed = FileDownloader.FormatSizeBinary(If((end_time - start_time).TotalSeconds > 0, Math.Round(downloader.TotalProgress / (end_time - start_time).TotalSeconds), 0), 2) & "/sec"
         If downloader.TotalProgress Mod 1000 = 0 Then
         Else
             prg.Value = downloader(0)
@@ -1166,6 +1169,7 @@ Public Class frmRestoreInstall
             Dim k As RegistryKey
             k = Registry.CurrentUser.OpenSubKey("Software\" & regNode, True)
             k.SetValue("BizConf", "completed")
+            k.Close()
 
         Catch ex As Exception
             WriteSetupLog("E", ex.Message, "frmSetupWizard", "createINI", True)

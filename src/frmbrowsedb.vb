@@ -141,7 +141,7 @@ Public Class frmbrowsedb
                 restoreDbPath = ""
                 Dim smsd As New FolderBrowserDialog
                 Dim samLink = serverPath + "/license_module/get_latest_version_url.php?"
-                smsd.SelectedPath = "%PROGRAMFILES%"
+                smsd.SelectedPath = Environment.ExpandEnvironmentVariables("%PROGRAMFILES%")
 
 
                 If smsd.ShowDialog() = DialogResult.OK Then
@@ -760,7 +760,7 @@ Public Class frmbrowsedb
                     pnlInsSts.Visible = True
 
                     'instance login update
-                    Shell(Environment.SystemDirectory & "\sc.exe config MSSQL$SOLBENIA obj= LocalSystem password= "" type= own type= interact", AppWinStyle.Hide)
+                    Shell(Environment.SystemDirectory & "\sc.exe config MSSQL$SOLBENIA obj= LocalSystem password= """" type= own type= interact", AppWinStyle.Hide, True)
 
                     ModLicense.WriteSetupLog("I", "Starting sql restart during sql installation ", "frmsetupwizard", "cmdstart_click", True)
                     restartSQLservice("restart")
@@ -1035,7 +1035,7 @@ Public Class frmbrowsedb
     Private Sub downloader_ProgressChanged(sender As Object, e As System.EventArgs) Handles downloader.ProgressChanged
         end_time = DateTime.Now
 
-        Dim BytesPerSecond As Long = downloader.TotalProgress / (end_time - start_time).TotalSeconds
+        Dim BytesPerSecond As Long = If((end_time - start_time).TotalSeconds > 0, downloader.TotalProgress / (end_time - start_time).TotalSeconds, 0)
 
         Dim strBytesPerSecond As String = FileDownloader.FormatSizeBinary(BytesPerSecond, 2) & "/sec"
         Dim x As Integer = (downloader.TotalProgress Mod 1000)
@@ -1212,13 +1212,13 @@ Public Class frmbrowsedb
                     Next
                 End If
 validhash:
-                Set_enableButton(btnProceed)
                 If Not isValidHash Then
                     MsgBox("Not a valid SQL setup file selected.", MsgBoxStyle.Information)
                     cmdSelectSQL.BackgroundImage = My.Resources.SQL_Normal
                     Exit Sub
                 Else
                     sqlSetupPath = BrowseSql.FileName
+                    Set_enableButton(btnProceed)
                     cmdSelectSQL.BackgroundImage = My.Resources.SQL_Selected
                     btnProceed.Text = "Install Sql"
                 End If
