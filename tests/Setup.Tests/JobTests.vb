@@ -179,10 +179,17 @@ Public Class JobTests
         Using form As frmInstaller = StartInstaller()
             Dim rows As String() = Nothing
             Dim assessment As New frmSysInfo(serverPath, "1001", "", False, "")
+            ' The dialog shows itself during its Load, before the assessment has filled it.
             Answering(Sub() assessment.ShowDialog(),
                       respond:=Function(f)
-                                   rows = assessment.dg_sysinfo.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
-                                   assessment.btn_proceed.PerformClick()
+                                   Dim filled As New Timer() With {.Interval = 100}
+                                   AddHandler filled.Tick, Sub()
+                                                               If Not assessment.pnl_sys_info.Visible Then Return
+                                                               filled.Dispose()
+                                                               rows = assessment.dg_sysinfo.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToArray()
+                                                               assessment.btn_proceed.PerformClick()
+                                                           End Sub
+                                   filled.Start()
                                    Return True
                                End Function)
 
