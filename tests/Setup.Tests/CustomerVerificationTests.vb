@@ -27,6 +27,16 @@ Public Class CustomerVerificationTests
     End Sub
 
     <Fact>
+    Public Sub ARegisteredEmailOfSeveralIsTheOneKept()
+        Using form As frmInstaller = StartInstaller()
+            ClickContinue(form, "1001", "owner@greenleaf.example")
+
+            Assert.True(form.framEdition.Visible)
+            Assert.Equal("owner@greenleaf.example", Emailid)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnUnregisteredContactGetsTheProgramsMessageAndStaysOnTheWelcomePage()
         Using form As frmInstaller = StartInstaller()
             ClickContinue(form, "1001", "9999999999")

@@ -254,6 +254,10 @@ Public Class JobTests
             Assert.Equal("RPOS6.5", SOLBENIA_ProductName)
             Assert.Equal({"Supermarket", "Apparel and Footwear", "Service"}, form.pnlVertical.Controls.OfType(Of RadioButton).Select(Function(r) r.Text))
             Assert.True(form.RbGOLive.Checked)
+            ' The business details' countries are listed once, though the choice loaded the page again.
+            Dim countries As String() = form.cmbCountry.Items.Cast(Of String).ToArray()
+            Assert.NotEmpty(countries)
+            Assert.Equal(countries.Distinct(), countries)
         End Using
     End Sub
 End Class

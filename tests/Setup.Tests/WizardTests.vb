@@ -70,6 +70,17 @@ Public Class WizardTests
     End Sub
 
     <Fact>
+    Public Sub TheClientInstallationForgetsAnOwnSetupItRefuses()
+        Using form As frmInstaller = StartInstaller(), client As New frmClientInsIp()
+            SOLBENIA_ProductName = "RPOS7"
+            Answering(Sub() CallPrivate(client, "cmdSelectPOS_Click", client.cmdSelectPOS, EventArgs.Empty), respond:=ChoosingFile(SetupFile("EvveVo RPOS7 Setup", "85")))
+
+            Assert.StartsWith("This installer will not support this version of the setup.", Messages.Last())
+            Assert.Equal("", GetType(frmClientInsIp).GetField("baseSetupFilePath", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(client))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnOwnSqlSetupIsRefusedUnlessItIsOneOfTheAllowedSetups()
         Using form As frmInstaller = StartInstaller()
             Dim notSql As String = Path.Combine(TestFolder.Create(), "SQLEXPR_x64_ENU.exe")
