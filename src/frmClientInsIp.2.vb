@@ -68,7 +68,7 @@ Partial Public Class frmClientInsIp
                 showStatusMessage("Please enter client name")
                 Exit Sub
             End If
-            WriteSetupLog("I", "Serve Ip : " & srvr_ip & "client Name: " & txtClientName.Text.ToString(), "frmClientInsIp_Load", "btnTestConnection_Click", True)
+            WriteSetupLog("I", "Serve Ip : " & srvr_ip & "client Name: " & txtClientName.Text, "frmClientInsIp_Load", "btnTestConnection_Click", True)
 
             showStatusMessage("Plese wait establishing connectivity to server..")
             ' Compares the entered text with this machine's address, so the client cannot name
@@ -139,8 +139,8 @@ Partial Public Class frmClientInsIp
         If btnProceed.Text.ToUpper = "NEXT" Then
             WriteSetupLog("I", "Button Click Next.", "frmClientInsIp_Load", "btnProceed_Click", True)
             ServerType = "C"
-            client_name = txtClientName.Text.ToString()
-            selectedPrdToInstall = cmbPrdAvailableList.Text.ToString()
+            client_name = txtClientName.Text
+            selectedPrdToInstall = cmbPrdAvailableList.Text
 
             ' There is no Case Else, so any other text leaves the product name, database and path
             ' key as they were.
@@ -259,7 +259,7 @@ Partial Public Class frmClientInsIp
             ClearInlineText(txtInstalledBy)
             ' A mobile number is required only for Partner/Employee, index 1. It must be at least
             ' 8 characters after trimming, so "1234567" is rejected.
-            If cmbInstalledby.SelectedIndex = 1 And (Trim(txtInstalledBy.Text.ToString())).Length < 8 Then
+            If cmbInstalledby.SelectedIndex = 1 And (Trim(txtInstalledBy.Text)).Length < 8 Then
                 showStatusMessage("Please enter valid mobile number in Installed by")
                 txtInstalledBy.Focus()
                 txtInstalledBy.SelectionLength = 0
@@ -271,13 +271,13 @@ Partial Public Class frmClientInsIp
             If cmbInstalledby.Text = "Self" Then
                 doPOSTtoCRM(53, "Self")
             Else
-                doPOSTtoCRM(53, txtInstalledBy.Text.ToString())
+                doPOSTtoCRM(53, txtInstalledBy.Text)
             End If
             showStatusMessage("Installation Started")
             Try
                 ' Runs the system-info step modally while this form is hidden. If that step
                 ' declines or throws, installation stops here.
-                Dim newfrm As New frmSysInfo(serverPath, custId, txtInstalledBy.Text.ToString(), True, client_name)
+                Dim newfrm As New frmSysInfo(serverPath, custId, txtInstalledBy.Text, True, client_name)
                 Me.Hide()
                 newfrm.ShowDialog()
                 MyBase.Show()

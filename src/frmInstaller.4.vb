@@ -492,11 +492,11 @@ Partial Public Class frmInstaller
                 End If
                 ' Indian mobile numbers must be exactly 10 characters. Other countries accept 6 to
                 ' 13 characters. Restores skip both checks.
-                If Txtmobile.Text.ToString.Count <> 10 And isconnectplus_restore = False And cmbCountry.Text.ToUpper() = "INDIA" Then
+                If Txtmobile.Text.Count <> 10 And isconnectplus_restore = False And cmbCountry.Text.ToUpper() = "INDIA" Then
                     MsgBox("Please enter a valid mobile number.", MsgBoxStyle.Information)
                     Txtmobile.Focus()
                     Exit Sub
-                ElseIf (Txtmobile.Text.ToString.Count <= 5 Or Txtmobile.Text.ToString.Count > 13) And isconnectplus_restore = False Then
+                ElseIf (Txtmobile.Text.Count <= 5 Or Txtmobile.Text.Count > 13) And isconnectplus_restore = False Then
                     MsgBox("Please enter a valid mobile number.", MsgBoxStyle.Information)
                     Txtmobile.Focus()
                     Exit Sub
@@ -539,7 +539,7 @@ Partial Public Class frmInstaller
                 Dim obj2 As New clsDBConn
                 obj2.DBConnection(baseDbName, "Fiduciary")
                 ' Single quotes are doubled so the mobile number stays inside the SQL literal.
-                obj2.ExecuteQry("update RSM_EMPLOYEE_MASTER SET  REM_MOBILE   = '" & Txtmobile.Text.ToString().Replace("'", "''") & "' where REM_EMP_ID = 1", Nothing, True, "")
+                obj2.ExecuteQry("update RSM_EMPLOYEE_MASTER SET  REM_MOBILE   = '" & Txtmobile.Text.Replace("'", "''") & "' where REM_EMP_ID = 1", Nothing, True, "")
                 If IsHqKit = True Then
                     WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "CustPhoneNumber", Txtmobile.Text)
                     ' If the HQ component install fails, the process ends.

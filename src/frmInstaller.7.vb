@@ -250,14 +250,14 @@ Partial Public Class frmInstaller
             End If
 
             ClearInlineText(txtInstalledBy)
-            If cmbInstalledby.SelectedIndex = 1 And Trim(txtInstalledBy.Text.ToString).Length < 8 Then
+            If cmbInstalledby.SelectedIndex = 1 And Trim(txtInstalledBy.Text).Length < 8 Then
                 showStatusMessage("Please enter valid mobile number in Installed by")
                 txtInstalledBy.Focus()
                 txtInstalledBy.SelectionLength = 0
                 Exit Sub
             End If
 
-            If cmbInstalledby.SelectedIndex = 1 And Trim(lblInstalledBy.Text.ToString.ToLower).Contains("hi") = False Then
+            If cmbInstalledby.SelectedIndex = 1 And Trim(lblInstalledBy.Text.ToLower).Contains("hi") = False Then
                 lblInstalledBy.Text = "Please enter mobile number associated with SAM"
                 lblInstalledBy.Show()
                 txtInstalledBy.Focus()
@@ -345,7 +345,7 @@ Partial Public Class frmInstaller
             End If
 
             If InstallType = "REINSTALL" Then
-                If txtbrowse.Text.ToString.Last = "\" Then
+                If txtbrowse.Text.Last = "\" Then
                     InstallationPath = txtbrowse.Text & maindirname
                 Else
                     InstallationPath = txtbrowse.Text & "\" & maindirname
@@ -366,9 +366,9 @@ Partial Public Class frmInstaller
             End If
 
             If InstallType <> "REINSTALL" Then
-                If txtbrowse.Text.ToString.Last = "\" And txtbrowse.Text.ToString.Contains("EvveVo" & SOLBENIA_ProductName) = False Then
+                If txtbrowse.Text.Last = "\" And txtbrowse.Text.Contains("EvveVo" & SOLBENIA_ProductName) = False Then
                     InstallationPath = txtbrowse.Text & "EvveVo" & SOLBENIA_ProductName
-                ElseIf txtbrowse.Text.ToString.Last <> "\" And txtbrowse.Text.ToString.Contains("EvveVo" & SOLBENIA_ProductName) = False Then
+                ElseIf txtbrowse.Text.Last <> "\" And txtbrowse.Text.Contains("EvveVo" & SOLBENIA_ProductName) = False Then
                     InstallationPath = txtbrowse.Text & "\" & "EvveVo" & SOLBENIA_ProductName
                 Else
                 End If

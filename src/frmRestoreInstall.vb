@@ -24,7 +24,7 @@ Public Class frmRestoreInstall
         WriteSetupLog("I", "frmRestoreInstall loaded", "frmRestoreInstall", "", True)
         'Default installation path
         txtBrowse.Text = get_freespaceDrivename() + "EvveVo"
-        WriteSetupLog("I", "Default Installation Path " & txtBrowse.Text.ToString, "frmRestoreInstall", "", True)
+        WriteSetupLog("I", "Default Installation Path " & txtBrowse.Text, "frmRestoreInstall", "", True)
         InstallationPath = txtBrowse.Text
         Set_enableButton(cmdBrowse)
         Set_enableButton(btnProceed)
@@ -89,7 +89,7 @@ Public Class frmRestoreInstall
     Private Sub btnProceed_Click(sender As Object, e As EventArgs) Handles btnProceed.Click
         Try
             ClearInlineText(txtInstalledBy)
-            If (cmbInstalledby.SelectedIndex = 1 And Trim(txtInstalledBy.Text.ToString).Length < 8) Then
+            If (cmbInstalledby.SelectedIndex = 1 And Trim(txtInstalledBy.Text).Length < 8) Then
                 showStatusMessage("Please enter valid mobile number in Installed by")
                 txtInstalledBy.Focus()
                 txtInstalledBy.SelectionLength = 0
@@ -101,7 +101,7 @@ Public Class frmRestoreInstall
             If cmbInstalledby.Text = "Self" Then
                 doPOSTtoCRM(53, "Self")
             Else
-                doPOSTtoCRM(53, txtInstalledBy.Text.ToString)
+                doPOSTtoCRM(53, txtInstalledBy.Text)
             End If
             If SOLBENIA_ProductName = "RPOS7" Then
                 restoreInstallPath = txtBrowse.Text + "\EvveVoRPOS7"
