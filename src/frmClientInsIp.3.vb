@@ -377,7 +377,7 @@ Partial Public Class frmClientInsIp
 
                 ' True here stops before any download or install, with InstallationPath already
                 ' set to the chosen folder.
-                If IsEnughSpace Then
+                If IsShortOfSpace Then
                     showStatusMessage("Selected drive doesn't have sufficient space. Minimum free drive space required atleast 5 GB to continue the installation")
                     Return
                 End If

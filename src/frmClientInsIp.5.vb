@@ -114,12 +114,11 @@ Partial Public Class frmClientInsIp
             lblfreediskspace.ForeColor = Color.FromArgb(79, 86, 100)
         End If
         If space < 5 Then
-            ' The flag is True when the drive is short of space, not when it has enough.
-            IsEnughSpace = True
+            IsShortOfSpace = True
             showStatusMessage("Selected drive doesn't have sufficient space. Minimum free drive space required atleast 5 GB to continue the installation")
             Exit Sub
         Else
-            IsEnughSpace = False
+            IsShortOfSpace = False
         End If
     End Sub
 

@@ -51,7 +51,7 @@ Partial Public Class frmClientInsIp
     Dim totalDownloadedFiles As Integer
     Dim inc_ver As Integer
     Dim flg As Boolean
-    Dim IsEnughSpace As Boolean
+    Dim IsShortOfSpace As Boolean
 
     Dim pdtname As String
 

@@ -252,13 +252,12 @@ Partial Public Class frmInstaller
       lblfreediskspace.Text = "Drive free space : " & drive_freedisp & " GB"
       lblfreediskspace.ForeColor = Color.FromArgb(79, 86, 100)
     End If
-    ' IsEnughSpace is True when the drive has under 5 GB free, and False otherwise.
     If drive_freedisp < 5 Then
-      IsEnughSpace = True
+      IsShortOfSpace = True
       showStatusMessage("Selected drive doesn't have sufficient space. Minimum free drive space required atleast 5 GB to continue the installation")
       Exit Sub
     Else
-      IsEnughSpace = False
+      IsShortOfSpace = False
       hideStatusMessage()
     End If
 

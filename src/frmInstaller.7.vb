@@ -87,7 +87,7 @@ Partial Public Class frmInstaller
                 End If
             End If
 
-            If IsEnughSpace Then
+            If IsShortOfSpace Then
                 showStatusMessage("Selected drive doesn't have sufficient space. Minimum free drive space required atleast 5 GB to continue the installation")
                 Exit Sub
             End If

@@ -180,7 +180,7 @@ Partial Public Class frmInstaller
     ''' <summary>
     ''' Boolean fields start as False, so this reads as not enough space until it is explicitly set.
     ''' </summary>
-    Dim IsEnughSpace As Boolean
+    Dim IsShortOfSpace As Boolean
     ''' <summary>
     ''' As a Shared field, this single count is shared by every frmInstaller instance rather than
     ''' held per form.

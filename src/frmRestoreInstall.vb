@@ -10,7 +10,7 @@ Public Class frmRestoreInstall
     Dim setup_filename, setup_file_version As String
     Dim is_ihavesetup_enabled As Boolean
     Dim sqlsetupPath As String
-    Dim IsEnughSpace As Boolean
+    Dim IsShortOfSpace As Boolean
     Dim prg As ProgressBar
     Dim lblprg As Label
     Public start_time As DateTime
@@ -131,7 +131,7 @@ Public Class frmRestoreInstall
                 doPOSTtoCRM(59, "Reinstall-Proceeding for reinstallation")
                 WriteSetupLog("I", "Proceeding for Reinstallation", "frmRestoreInstall", "", True)
 
-                If IsEnughSpace Then
+                If IsShortOfSpace Then
                     showStatusMessage("Selected drive doesn't have sufficient space. Minimum free drive space required atleast 5 GB to continue the installation")
                     WriteSetupLog("I", "System does not enough space to Install", "frmRestoreInstall", "", True)
                     Exit Sub
@@ -664,10 +664,10 @@ Public Class frmRestoreInstall
 
         If free_space < 5 Then
             'use a label to display that they dont have sufficient space tochoose a different drive or a different installation path and force it
-            IsEnughSpace = True
+            IsShortOfSpace = True
             showStatusMessage("Selected drive doesn't have sufficient space. Minimum free drive space required atleast 5 GB to continue the installation")
         Else
-            IsEnughSpace = False
+            IsShortOfSpace = False
             hideStatusMessage()
         End If
 
