@@ -22,7 +22,7 @@ Partial Public Class frmInstaller
         Try
             Dim ls_edville As String
             Dim strbizLicenceType As String
-            Dim dH As String
+            Dim passwd As String
             Dim newOrderNo As Object = Now.ToString("ddyyhhMMss")
             newOrderNo = Mid(newOrderNo, 1, 5) + "-" + Mid(newOrderNo, 6, 5) + "-00000-0000"
             If defVerticalId <> 0 Then
@@ -69,7 +69,7 @@ Partial Public Class frmInstaller
                 strbizLicenceType = "Trial"
             End If
             Md5Obj = New MD5()
-            dH = UCase(Md5Obj.DigestStrToHexStr(UserPwd))
+            passwd = UCase(Md5Obj.DigestStrToHexStr(UserPwd))
             Dim dotnetVersion As String = GetVersionFromRegistry()
             Dim OsName As String = getOsName()
             Dim osVersion As Integer = Environment.OSVersion.Version.Major
@@ -92,7 +92,7 @@ Partial Public Class frmInstaller
                 PrintLine(1, "Database-")
                 PrintLine(1, "setup version-")
                 PrintLine(1, "Username-")
-                PrintLine(1, "Password-" & dH)
+                PrintLine(1, "Password-" & passwd)
                 PrintLine(1, "ProductSetup-" & strbizLicenceType)
                 PrintLine(1, "Test Message")
                 PrintLine(1, "DotnetVer-" & dotnetVersion)
@@ -122,7 +122,7 @@ Partial Public Class frmInstaller
                     PrintLine(1, "Database-" & sqlversion)
                     PrintLine(1, "setup version-" & version)
                     PrintLine(1, "Username-" & DefUserName)
-                    PrintLine(1, "Password-" & dH)
+                    PrintLine(1, "Password-" & passwd)
                     PrintLine(1, "ProductSetup-" & strbizLicenceType)
                     PrintLine(1, "DotnetVer-" & dotnetVersion)
                     PrintLine(1, "OsName-" & OsName)
@@ -174,7 +174,7 @@ Partial Public Class frmInstaller
                     PrintLine(1, "Database-" & sqlversion)
                     PrintLine(1, "setup version-" & version)
                     PrintLine(1, "Username-" & DefUserName)
-                    PrintLine(1, "Password-" & dH)
+                    PrintLine(1, "Password-" & passwd)
                     PrintLine(1, "ProductSetup-" & strbizLicenceType)
                     PrintLine(1, "MallManagerinstalled-")
                     PrintLine(1, "MallManagerType-")
@@ -227,7 +227,7 @@ Partial Public Class frmInstaller
                     PrintLine(1, "ProductName-," & Trim(VerticalName))
                     PrintLine(1, "ProductIdList-," & VerticalId)
                     PrintLine(1, "Language-" & RegLang)
-                    PrintLine(1, "Password-" & dH)
+                    PrintLine(1, "Password-" & passwd)
                     PrintLine(1, "DotnetVer-" & dotnetVersion)
                     PrintLine(1, "OsName-" & OsName)
                     PrintLine(1, "OsVersion-" & osVersion)
