@@ -219,8 +219,7 @@ Module ModLicense
                             "'&ins_type=" & LicTypeFLG & "&sm_prod_name=" & version & "&key_id=" & PosttoCRMHeaderValue & _
                             "&time_taken=" & DateDiff(DateInterval.Second, time1, Now)
         time1 = Now
-        Dim rerult As String = WebRequest_overrided(url, "GET", "", "doPOSTtoCRM")
-        Return rerult
+        Return WebRequest_overrided(url, "GET", "", "doPOSTtoCRM")
     End Function
 
 End Module

@@ -181,7 +181,7 @@ Module modCommon
     Public zipselected As Boolean
     Public systemNameMismatch As Boolean
 
-    'UAT-738 made public for Update error log process
+    'made public for Update error log process
     Public selectedPrdToInstall As String
     'Global var used in moculist
 
@@ -228,17 +228,14 @@ Module modCommon
     Public DownloadedId As String = ""
 
     Public ConnectPlusRequestId As String = ""
-    'UAT-2310-Far. 
     Public ConnectPlusPreVersion As String = ""
     Public ConnectPlusDBversion As String = ""
     Public WiVersion As String = ""
-    'UAT-2310-Far.
 
     Public isHq As Boolean = False
 
     Public restoreReasonFromCustomer As String = ""
 
-    ' UAT-2985
     Public Function ShellAndWait(ByVal ExeFullPath As String, Optional ByVal TimeOutValue As Long = 0) As Boolean
         Try
             ' When the file is absent, nothing is started and no error is raised.
@@ -404,7 +401,6 @@ Module modCommon
         End Using
     End Function
 
-    ' UAT-2140
     Public Function getOsName() As String
         ' Environment.OSVersion on the .NET Framework reports 6.2 on Windows 8 and later unless
         ' the application manifest declares support for them. Such machines therefore land in case
