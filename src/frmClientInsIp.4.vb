@@ -231,7 +231,6 @@ Partial Public Class frmClientInsIp
                     Dim procInfo As Process
                     procInfo = Process.Start(baseSetupFilePath, "/VERYSILENT /NORESTART /DIR=""" & InstallationPath & """ /INSTALL=AUTO")
                     WriteSetupLog("Installation process started of " & baseSetupFilePath & "in " & InstallationPath, "frmClientInsIp_Load", "Installation", "", True)
-                    Dim intPID As Integer = procInfo.Id
                     ' Polls with DoEvents so the form stays responsive while the setup runs. The
                     ' flag is also set after the loop, once the setup has exited with code zero.
                     While procInfo.HasExited = False

@@ -52,8 +52,6 @@ Partial Public Class frmClientInsIp
                     Dim p = Process.Start(sqlsetupPath, sqlsetupArgument)
                     WriteSetupLog("I", "Sql Setup file process started.", "frmClientInsIp")
 
-                    Dim result As Integer = p.Id
-
                     ' Pumping messages keeps the marquee moving while setup runs, so other events
                     ' on this form can fire during the wait.
                     While p.HasExited = False
@@ -147,7 +145,7 @@ Partial Public Class frmClientInsIp
     Private Sub cmdSelectSQL_Click(sender As Object, e As EventArgs) Handles cmdSelectSQL.Click
         Dim ToolTip1 = New ToolTip()
         Dim txtLogFile = New OpenFileDialog()
-        Dim strsql, ageval As String
+        Dim strsql As String
         Dim isSQLFile As Boolean
         Try
             txtLogFile.Title = "Browse the MS SQL setup file"
@@ -157,7 +155,6 @@ Partial Public Class frmClientInsIp
 
                 Dim getHash As New clsHashValue
                 Dim versionInfo As System.Diagnostics.FileVersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(txtLogFile.FileName)
-                Dim getproductname = versionInfo.ProductName
                 Dim isProductExecutableFile As Boolean
                 ' ProductName is Nothing for files without version info. The ToUpper call then
                 ' throws, and the catch only logs it.
@@ -197,11 +194,6 @@ Partial Public Class frmClientInsIp
                     cmdSelectSQL.BackgroundImage = My.Resources.SQL_Selected
                     btnProceed.Text = "Install Sql"
                 End If
-
-            End If
-            ageval = txtLogFile.FileName
-
-            If ageval = "" Then
 
             End If
         Catch ex As Exception
@@ -371,10 +363,6 @@ Partial Public Class frmClientInsIp
                 End If
 
             End If
-            If restoreDbPath <> "" Then
-
-            End If
-
             If restoreDbPath = "" Then
 
                 WriteSetupLog("I", "Path not selected", "frmBrowseDb")

@@ -444,9 +444,6 @@ Partial Public Class frmInstaller
                     Label10.Visible = False
                     chkDownload.Visible = True
                     chkDownload.Checked = False
-                    If customerType = "EMPLOYEE" Then
-
-                    End If
                 ElseIf EvaluationMode <> "demo" And InstallType <> "SWITCHTOLIVE" Then
                     pnlOrderno.Visible = True
                     chkDownload.Visible = True
@@ -926,8 +923,6 @@ importcontinue:
                             Wrninglist = Errorlist(i)
                         End If
                     Next
-                    If Wrninglist <> "" Then
-                    End If
                 End If
 
                 PnlWebreporter.Visible = False

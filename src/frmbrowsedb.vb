@@ -1224,8 +1224,6 @@ validhash:
                 End If
 
             End If
-            If Not BrowseSql.FileName = "" Then
-            End If
 
         Catch ex As Exception
             ModLicense.WriteSetupLog("E", ex.Message, "frmSetupWizard", "cmdSelectSQL.Click", True)
