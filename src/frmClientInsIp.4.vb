@@ -452,7 +452,7 @@ Partial Public Class frmClientInsIp
 
     Private Sub cmdBrowse_Click(sender As Object, e As EventArgs) Handles cmdBrowse.Click
         Dim FBD As New FolderBrowserDialog
-        FBD.SelectedPath = Environment.GetFolderPath(Environment.SpecialFolder.ProgramFiles)
+        FBD.SelectedPath = Environment.ExpandEnvironmentVariables("%PROGRAMFILES%")
         If FBD.ShowDialog() = DialogResult.OK Then
             ' Both restoreInstallPath and InstallationPath take the chosen folder. The drive box
             ' shows its root.

@@ -108,17 +108,15 @@ Partial Public Class frmInstaller
 
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "RPOS7PATH", InstallationPath)
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
-                ' The key is created first so that OpenSubKey does not return Nothing.
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo").Close()
-                Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\EvveVo", True)
+                ' CreateSubKey opens the key for writing, creating it when it does not exist.
+                Using regKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
                     regKey.SetValue("RPOS7PATH", InstallationPath)
                 End Using
             ElseIf SOLBENIA_ProductName = "RPOS6.5" Then
                 cdbObj.ExecuteQry("UPDATE medishopdb..MED_INV_CONFIG SET MIC_CAT_NAME='" & Replace(InstallationPath, "'", "''") & "' where MIC_TYPE='RPTPATH'", Nothing, True, "")
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "RPOSPATH", InstallationPath)
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "ADB_REINS", "1")
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo").Close()
-                Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\EvveVo", True)
+                Using regKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
                     regKey.SetValue("RPOSPATH", InstallationPath)
                 End Using
             ElseIf SOLBENIA_ProductName = "DE6" Then
@@ -129,8 +127,7 @@ Partial Public Class frmInstaller
 
                 ' Only DE6 stores the encrypted product key in localdata.ini.
                 WriteIniValue(InstallationPath & "\localdata.ini", "LOCAL", "Scathed", fnencrypt(Trim(productKey), "<ENCRYPTION_KEY>"))
-                Registry.CurrentUser.CreateSubKey("Software\EvveVo").Close()
-                Using regKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\EvveVo", True)
+                Using regKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvveVo")
                     regKey.SetValue("DEPATH", InstallationPath)
                 End Using
             End If
